@@ -1,0 +1,481 @@
+Option Explicit On
+Option Strict On
+Imports LorneDor.ClientVariable
+Imports LorneDor.Variable
+
+Partial Module MainFunction
+    ''' <summary>
+    ''' Age in whole years at the league reference date, or at the current date when none is set.
+    ''' </summary>
+    Public Function AgeFromDate(ByVal dtDate As Date) As Short
+        Try
+            Dim dtCalculatingDate As Date
+            ' Output page 39 uses the free-agent reference date when that option is on.
+            If intOutputPage = 39 And udtLeague.booFreeAgentUseDateAgeCalculation Then
+                dtCalculatingDate = udtLeague.dtFreeAgentDateAgeCalculation
+            ElseIf udtLeague.booUseDateAgeCalculation Then
+                dtCalculatingDate = udtLeague.dtDateAgeCalculation
+            Else
+                dtCalculatingDate = Date.Now
+            End If
+            ' Example: 10,000 days / 365.25 = 27.38, and Fix gives 27. A birth date after the
+            ' reference date gives a negative value, which is clamped to 0.
+            AgeFromDate =
+                CShort(Fix(
+                    ((dtCalculatingDate.Subtract(dtDate)).Days) / 365.25))
+            If AgeFromDate < 0 Then AgeFromDate = 0
+        Catch ex As Exception
+            ' Any error yields age 0.
+            CatchError(ex)
+            AgeFromDate = 0
+        End Try
+    End Function
+    ''' <summary>
+    ''' Sets pro and farm lineups for intDay, first for skaters and then for goalies. Partial mode
+    ''' keeps the current pro group first and never sends scratched players to the farm.
+    ''' </summary>
+    Public Sub AutoRoster(ByVal intTeam As Short, ByVal intDay As Short, ByVal booVerbose As Boolean, Optional ByVal booPartial As Boolean = False)
+        Try
+            ' intTeam must be 1 to 100 and in use.
+            If intTeam < 1 Or intTeam > 100 Then
+                GeneralError()
+                Exit Sub
+            End If
+            If udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Exit Sub
+            End If
+            Dim intPlayerSend As Short
+            Dim intNumSend As Integer
+            ' Indexes 1 to 4 first count players per position. The array is then reused for the
+            ' minimums still owed.
+            Dim intPlayer() As Integer = New Integer(5) {}
+            Dim intPlayerCount As Integer
+            Dim intPlayerCheck As Integer
+            Dim intPlayerSendByWaivers As Integer
+            Dim booCapHit As Boolean
+            Dim intMax As Integer
+            Dim IstrError As String = ""
+            Dim intProNumOfDay As Short
+            Dim intFarmNumOfDay As Short
+            ' Days left in each schedule, counting the next day. Example: 82 total with next day
+            ' 60 gives 23. After the schedule ends the value is held at 0.
+            intProNumOfDay = CShort(udtLeague.intProScheduleTotalDay - udtLeague.intNextDay + 1)
+            intFarmNumOfDay = CShort(udtLeague.intFarmScheduleTotalDay - udtLeague.intNextDay + 1)
+            If intProNumOfDay < 0 Then intProNumOfDay = 0
+            If intFarmNumOfDay < 0 Then intFarmNumOfDay = 0
+            ' intMax is the projected payroll that each promotion is tested against. Its base
+            ' depends on intSalaryCap, and any other mode starts at 0.
+            If udtLeague.intSalaryCap = 3 Then
+                intMax = PayrollPro(intTeam, 1, True)
+                If udtLeague.booCoachinPayRoll = True Then
+                    intMax = intMax + PayrollCoach(intTeam)
+                End If
+                If udtLeague.booFarmPayRoll = True Then
+                    intMax = intMax + PayrollFarm(intTeam, 1, True)
+                End If
+            ElseIf udtLeague.intSalaryCap = 6 Then
+                intMax = PayrollPro(intTeam, 0, True)
+                If udtLeague.booCoachinPayRoll = True Then
+                    intMax = intMax + PayrollCoach(intTeam)
+                End If
+                If udtLeague.booFarmPayRoll = True Then
+                    intMax = intMax + PayrollFarm(intTeam, 0, True)
+                End If
+            ElseIf udtLeague.intSalaryCap = 1 Or udtLeague.intSalaryCap = 2 Then
+                intMax = CInt(udtTeam(intTeam).lngPayroll +
+                              CUInt(ExpensePerDaysPro(intTeam, udtLeague.booCoachinPayRoll, 1, True) * intProNumOfDay))
+                If udtLeague.booFarmPayRoll = True Then
+                    intMax = CInt(intMax + udtTeam(intTeam).udtFarm.lngPayroll +
+                        CUInt(ExpensePerDaysFarm(intTeam, udtLeague.booCoachinPayRoll, 1, True) * intFarmNumOfDay))
+                End If
+            ElseIf udtLeague.intSalaryCap = 4 Or udtLeague.intSalaryCap = 5 Then
+                intMax = CInt(udtTeam(intTeam).lngPayroll +
+                              CUInt(ExpensePerDaysPro(intTeam, udtLeague.booCoachinPayRoll, 0, True) * intProNumOfDay))
+                If udtLeague.booFarmPayRoll = True Then
+                    intMax = CInt(intMax + udtTeam(intTeam).udtFarm.lngPayroll +
+                        CUInt(ExpensePerDaysFarm(intTeam, udtLeague.booCoachinPayRoll, 0, True) * intFarmNumOfDay))
+                End If
+            Else
+                intMax = 0
+            End If
+            ' Bonuses count toward the same total.
+            If udtLeague.booBonusinPayroll = True Then
+                intMax = intMax + udtTeam(intTeam).lngSpecialSalaryCap(1)
+            End If
+            ResetPlaceArray()
+            Dim intFarmInGame As Integer
+            ' The farm dresses one player fewer than intFarmPlayerInGame unless the league or the
+            ' team uses a full farm.
+            intFarmInGame = udtLeague.intFarmPlayerInGame - 1
+            If udtLeague.booFullFarm = True Or udtTeam(intTeam).udtFarm.booFullFarm = True Then
+                intFarmInGame = intFarmInGame + 1
+            End If
+            intPlayerCheck = 0 : intNumSend = 0
+            For intPlayerSend = 1 To 10000
+                If udtPlayer(intPlayerSend).booUse = True And udtPlayer(intPlayerSend).intTeam = intTeam Then
+                    ' Condition is projected to intDay at the slowest recovery rate. Example:
+                    ' condition 90, sngLowestRecoveryRate 2.5 and intDay 3 give 95, which passes.
+                    ' The suspension test passes only when intSuspension is below intDay.
+                    If udtPlayer(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtPlayer(intPlayerSend).intSuspension - intDay) < 0 And udtPlayer(intPlayerSend).intContract > 0 And udtPlayer(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtPlayer(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
+                        If udtPlayer(intPlayerSend)(1) = True Then intPlayer(1) += 1
+                        If udtPlayer(intPlayerSend)(2) = True Then intPlayer(2) += 1
+                        If udtPlayer(intPlayerSend)(3) = True Then intPlayer(3) += 1
+                        If udtPlayer(intPlayerSend)(4) = True Then intPlayer(4) += 1
+                        intNumSend += 1
+                        intPlaceNum(intNumSend) = Overall(intPlayerSend) : intPlace(intNumSend) = intPlayerSend
+                        If booPartial = True Then
+                            ' In partial mode, players at status 2 or above get 100 added to their
+                            ' sort key, which pushes them toward the top of the ranking.
+                            If udtPlayer(intPlayerSend).intStatus(intDay) >=
+                               2 Then intPlaceNum(intNumSend) += 100S
+                        End If
+                    ElseIf udtPlayer(intPlayerSend).sngCondition < 95 Or udtPlayer(intPlayerSend).intSuspension <> 0 Or udtPlayer(intPlayerSend).lngSalary(1) < udtLeague.lngMinimumSalary Or udtPlayer(intPlayerSend).lngSalary(1) > udtLeague.lngMaxSalary Then
+                        ' Players failing on their current state leave the lineups: status 3
+                        ' becomes 2 and 1 becomes 0. A player who fails only on intContract
+                        ' matches neither branch and keeps his status.
+                        If udtPlayer(intPlayerSend).intStatus(intDay) = 3 Then PlayerStatus(intPlayerSend, 2, 100)
+                        If udtPlayer(intPlayerSend).intStatus(intDay) = 1 Then PlayerStatus(intPlayerSend, 0, 100)
+                    End If
+                End If
+            Next
+            ' Array.Sort orders ascending from index 1 over intNumSend entries, so picks walk down
+            ' from intPlaceNum(0) to take the highest key first. Slot 0 is outside the sort and
+            ' then holds the count.
+            Array.Sort(intPlaceNum, intPlace, 1, intNumSend) : intPlaceNum(0) = CShort(intNumSend)
+            booCapHit = False
+            ' A full farm must cover pro and farm minimums together, which needs 36 skaters
+            ' instead of 18. The forward total adds three flags, so a player with several
+            ' positions counts once for each.
+            If udtLeague.booFullFarm = True Or udtTeam(intTeam).udtFarm.booFullFarm = True Then
+                If intPlaceNum(0) < 36 Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough Players available!" & vbNewLine
+                End If
+                If intPlayer(1) < CShort(udtLeague.intProMinC + udtLeague.intFarmMinC) Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
+                End If
+                If intPlayer(2) < CShort(udtLeague.intProMinLW + udtLeague.intFarmMinLW) Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
+                End If
+                If intPlayer(3) < CShort(udtLeague.intProMinRW + udtLeague.intFarmMinRW) Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
+                End If
+                If intPlayer(1) + intPlayer(2) + intPlayer(3) < CShort(udtLeague.intProMinForward + udtLeague.intFarmMinForward) Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough Forward available!" & vbNewLine
+                End If
+                If intPlayer(4) < CShort(udtLeague.intProMinD + udtLeague.intFarmMinD) Then
+                    IstrError = IstrError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
+                End If
+            Else
+                If intPlaceNum(0) < 18 Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough Players available!" & vbNewLine
+                End If
+                If intPlayer(1) < udtLeague.intProMinC Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
+                End If
+                If intPlayer(2) < udtLeague.intProMinLW Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
+                End If
+                If intPlayer(3) < udtLeague.intProMinRW Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
+                End If
+                If intPlayer(1) + intPlayer(2) + intPlayer(3) < udtLeague.intProMinForward Then
+                    booCapHit = True : IstrError = IstrError & "Not Enough Forward available!" & vbNewLine
+                End If
+                If intPlayer(4) < udtLeague.intProMinD Then
+                    IstrError = IstrError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
+                End If
+            End If
+            ' Any shortfall exits before lineup moves. Demotions of unfit players made in the loop
+            ' above are already applied.
+            If booCapHit = True Then
+                If booVerbose Then MsgE(IstrError, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            Dim booCheckExtraStop As Boolean
+            Dim booCheckExtra As Boolean
+            booCheckExtraStop = False : booCheckExtra = False
+            ' intPlayer now holds the minimums still owed, with index 5 for forwards.
+            intPlayer(1) = udtLeague.intProMinC : intPlayer(2) = udtLeague.intProMinLW : intPlayer(3) = udtLeague.intProMinRW : intPlayer(4) = udtLeague.intProMinD : intPlayer(5) = udtLeague.intProMinForward
+            intPlayerCheck = 0
+            For intNumSend = intPlaceNum(0) To 1 Step -1
+                Do
+                    If intNumSend = 0 Then Exit For
+                    ' When the slots left only just cover the unmet position minimums, a player is
+                    ' dressed only if he fills one of them. Anyone else is scratched if currently
+                    ' dressed, and the cursor drops to the next rank within the same pass of the
+                    ' For.
+                    If booCheckExtraStop = True Then
+                        If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then
+                        ElseIf (udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
+                        Else
+                            If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(intPlace(intNumSend), 2, intDay)
+                            ' Lowering intNumSend and using Continue Do skips a player without
+                            ' leaving the For iteration. Reaching 0 ends the whole pass.
+                            intNumSend -= 1
+                            Continue Do
+                        End If
+                    End If
+                    ' Only players below status 2 face the cap and pro-eligibility tests. Players
+                    ' already at 2 or 3 are kept without them.
+                    If udtPlayer(intPlace(intNumSend)).intStatus(intDay) < 2 Then
+                        If udtLeague.intSalaryCap = 1 Or udtLeague.intSalaryCap = 3 Or udtLeague.intSalaryCap = 4 Or udtLeague.intSalaryCap = 6 Then
+                            If intMax + udtPlayer(intPlace(intNumSend)).lngSalary(1) > udtLeague.lngSalaryCapValue Then
+                                intNumSend -= 1 : Continue Do
+                            End If
+                        ElseIf udtLeague.intSalaryCap = 2 Or udtLeague.intSalaryCap = 5 Then
+                            If intMax + udtPlayer(intPlace(intNumSend)).lngSalary(1) >
+                               udtLeague.lngSalaryCapValue + udtTeam(intTeam).lngFinance Then
+                                intNumSend -= 1 : Continue Do
+                            End If
+                        End If
+                        If udtPlayer(intPlace(intNumSend)).booCanPlayPro = False Or
+                                udtPlayer(intPlace(intNumSend)).booAutoRosterCanPlayPro = False Then
+                            intNumSend -= 1 : Continue Do
+                        End If
+                        Transaction(udtPlayer(intPlace(intNumSend)).strName & " of " & udtTeam(intTeam).strName &
+                                    " was sent to pro.", TransactionType.SendToPro)
+                        ' Promotion swaps the farm share of the salary for the full salary.
+                        ' Example: a salary of 1,000,000 at intFarmSalaryPct 10 raises intMax by
+                        ' 900,000.
+                        intMax = intMax - CInt(udtLeague.intFarmSalaryPct / 100 * udtPlayer(intPlace(intNumSend)).lngSalary(1))
+                        intMax = intMax + CInt(udtPlayer(intPlace(intNumSend)).lngSalary(1))
+                    End If
+                    Exit Do
+                Loop
+                If Not udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(intPlace(intNumSend), 3, intDay)
+                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
+                If udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
+                If udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
+                If udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
+                If udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
+                ' Example: 20 pro slots, 17 already dressed, one C and two D still owed gives 3 >=
+                ' 20 - 17, so the next picks must fill those. The ElseIf test counts the forward
+                ' minimum (index 5) instead of C, LW and RW.
+                If intPlayer(1) + intPlayer(2) + intPlayer(3) + intPlayer(4) >= udtLeague.intProPlayerInGame - intPlayerCheck Then
+                    booCheckExtraStop = True : booCheckExtra = False
+                ElseIf intPlayer(4) + intPlayer(5) >= udtLeague.intProPlayerInGame - intPlayerCheck Then
+                    booCheckExtraStop = True : booCheckExtra = True
+                Else
+                    booCheckExtraStop = False : booCheckExtra = False
+                End If
+                If intPlayerCheck >= udtLeague.intProPlayerInGame Then
+                    Exit For
+                End If
+            Next
+            ' After Exit For, intNumSend is the last dressed rank, so every still-dressed player
+            ' ranked below it is scratched. If the For ran out instead, the counter ends at 0 and
+            ' this loop does not run.
+            For intNumSend = intNumSend - 1 To 1 Step -1
+                If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(intPlace(intNumSend), 2, intDay)
+            Next
+            If Not booPartial Then
+                ' With booSendToFarmMaxTrasactionDate set and the trade deadline reached, no
+                ' scratched player is sent down and farm selection starts at once.
+                If udtLeague.booSendToFarmMaxTrasactionDate = True And TradeDeadLine() = True Then GoTo TradeDeadLineReached
+                For intNumSend = 1 To intPlaceNum(0)
+                    If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 2 Then
+                        If WaiverCheckPlayer(CShort(intPlace(intNumSend))) = False And
+                                Overall(CShort(intPlace(intNumSend))) <= udtLeague.intMaxFarmOv And
+                                udtPlayer(intPlace(intNumSend)).booCanPlayFarm = True And
+                                udtPlayer(intPlace(intNumSend)).booAutoRosterCanPlayFarm = True Then
+                            ' A salary above lngFarmMaxSalary keeps the player scratched and
+                            ' counts him toward the waiver warning. A limit of 0 applies no cap.
+                            If udtPlayer(intPlace(intNumSend)).lngSalary(1) > udtLeague.lngFarmMaxSalary And
+                                    udtLeague.lngFarmMaxSalary > 0 Then
+                                PlayerStatus(intPlace(intNumSend), 2, intDay)
+                                intPlayerSendByWaivers += 1
+                            Else
+                                PlayerStatus(intPlace(intNumSend), 1, intDay)
+                                Transaction(udtPlayer(intPlace(intNumSend)).strName & " of " & udtTeam(intTeam).strName &
+                                    " was sent to farm.", TransactionType.SendToFarm)
+                                ' Reverse of the promotion swap. The same 1,000,000 salary at 10
+                                ' percent lowers intMax by 900,000.
+                                intMax = intMax + CInt(udtLeague.intFarmSalaryPct / 100 * udtPlayer(intPlace(intNumSend)).lngSalary(1))
+                                intMax = intMax - CInt(udtPlayer(intPlace(intNumSend)).lngSalary(1))
+                            End If
+                        Else
+                            intPlayerSendByWaivers += 1
+                        End If
+                    End If
+                Next
+            End If
+TradeDeadLineReached:
+            booCheckExtraStop = False : booCheckExtra = False : intPlayer(1) = udtLeague.intFarmMinC : intPlayer(2) = udtLeague.intFarmMinLW : intPlayer(3) = udtLeague.intFarmMinRW : intPlayer(4) = udtLeague.intFarmMinD : intPlayer(5) = udtLeague.intFarmMinForward : intPlayerCheck = 0
+            For intNumSend = intPlaceNum(0) To 1 Step -1
+                Do
+                    If intNumSend = 0 Then Exit For
+                    ' Pro players (status above 1) are passed over. Continue For moves straight to
+                    ' the next rank without a second decrement.
+                    If udtPlayer(intPlace(intNumSend)).intStatus(intDay) > 1 Then Continue For
+                    If booCheckExtraStop = True Then
+                        If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then
+                        ElseIf (udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
+                        Else
+                            If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(intPlace(intNumSend), 0, intDay)
+                            intNumSend -= 1
+                            Continue Do
+                        End If
+                    End If
+                    Exit Do
+                Loop
+                If Not udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(intPlace(intNumSend), 1, intDay)
+                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
+                If udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
+                If udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
+                If udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
+                If udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
+                If intPlayer(1) + intPlayer(2) + intPlayer(3) + intPlayer(4) >= udtLeague.intFarmPlayerInGame - intPlayerCheck Then
+                    booCheckExtraStop = True : booCheckExtra = False
+                ElseIf intPlayer(4) + intPlayer(5) >= udtLeague.intFarmPlayerInGame - intPlayerCheck Then
+                    booCheckExtraStop = True : booCheckExtra = True
+                Else
+                    booCheckExtraStop = False : booCheckExtra = False
+                End If
+                ' The farm stops at intFarmInGame, which is one below intFarmPlayerInGame unless a
+                ' full farm applies.
+                If intPlayerCheck >= intFarmInGame Then
+                    Exit For
+                End If
+            Next
+            For intNumSend = intNumSend - 1 To 1 Step -1
+                If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(intPlace(intNumSend), 0, intDay)
+            Next
+            ' Goalies reuse the same ranking arrays, so they are reset first.
+            ResetPlaceArray()
+            intNumSend = 0
+            For intPlayerSend = 1 To 1000
+                If udtGoaler(intPlayerSend).booUse = True And udtGoaler(intPlayerSend).intTeam = intTeam Then
+                    If udtGoaler(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtGoaler(intPlayerSend).intSuspension - intDay) < 0 And udtGoaler(intPlayerSend).intContract > 0 And udtGoaler(intPlayerSend)(1) >= udtLeague.lngMinimumSalary And udtGoaler(intPlayerSend)(1) <= udtLeague.lngMaxSalary Then
+                        intNumSend += 1
+                        ' Goalies share the id range with skaters at an offset of 10000, so
+                        ' Overall and PlayerStatus take the index plus 10000.
+                        intPlaceNum(intNumSend) = Overall(CShort(intPlayerSend + 10000)) : intPlace(intNumSend) = intPlayerSend
+                        If booPartial = True Then
+                            If udtGoaler(intPlayerSend).intStatus(intDay) >=
+                               2 Then intPlaceNum(intNumSend) += 100S
+                        End If
+                    ElseIf udtGoaler(intPlayerSend).intSuspension <> 0 Or
+                            udtGoaler(intPlayerSend).sngCondition < 95 Or
+                            udtGoaler(intPlayerSend)(1) < udtLeague.lngMinimumSalary Or
+                            udtGoaler(intPlayerSend)(1) > udtLeague.lngMaxSalary Then
+                        If udtGoaler(intPlayerSend).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlayerSend + 10000), 2, 100)
+                        If udtGoaler(intPlayerSend).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlayerSend + 10000), 0, 100)
+                    End If
+                End If
+            Next
+            Array.Sort(intPlaceNum, intPlace, 1, intNumSend) : intPlaceNum(0) = CShort(intNumSend)
+            ' A full farm needs four goalies, otherwise two.
+            If udtLeague.booFullFarm = True Or udtTeam(intTeam).udtFarm.booFullFarm = True Then
+                If intPlaceNum(0) < 4 Then
+                    If booVerbose Then MsgE("Not Enough " & strPosition(5) & " available!", MessageBoxIcon.Exclamation)
+                    Exit Sub
+                End If
+            ElseIf intPlaceNum(0) < 2 Then
+                If booVerbose Then MsgE("Not Enough " & strPosition(5) & " available!", MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+            intPlayerCount = 0
+            For intNumSend = intPlaceNum(0) To 1 Step -1
+                Do
+                    ' If every remaining goalie is skipped, the whole routine ends here. No farm
+                    ' goalies are set, no waiver warning is shown and no run transaction is
+                    ' logged.
+                    If intNumSend = 0 Then Exit Sub
+                    If udtGoaler(intPlace(intNumSend)).intStatus(intDay) < 2 Then
+                        If udtLeague.intSalaryCap = 1 Or udtLeague.intSalaryCap = 3 Or udtLeague.intSalaryCap = 4 Or udtLeague.intSalaryCap = 6 Then
+                            If intMax + udtGoaler(intPlace(intNumSend))(1) > udtLeague.lngSalaryCapValue Then
+                                intNumSend -= 1 : Continue Do
+                            End If
+                        ElseIf udtLeague.intSalaryCap = 2 Or udtLeague.intSalaryCap = 5 Then
+                            If intMax + udtGoaler(intPlace(intNumSend))(1) >
+                               udtLeague.lngSalaryCapValue + udtTeam(intTeam).lngFinance Then
+                                intNumSend -= 1 : Continue Do
+                            End If
+                        End If
+                        If udtGoaler(intPlace(intNumSend)).booCanPlayPro = False Or
+                                udtGoaler(intPlace(intNumSend)).booAutoRosterCanPlayPro = False Then
+                            intNumSend -= 1 : Continue Do
+                        End If
+                        ' A promoted goalie is set to 2 first. The status check after the loop
+                        ' then dresses him as 3.
+                        PlayerStatus(CShort(intPlace(intNumSend) + 10000), 2, intDay)
+                        Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " & udtTeam(intTeam).strName &
+                                    " was sent to pro.", TransactionType.SendToPro)
+                        intMax = intMax - CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
+                        intMax = intMax + CInt(udtGoaler(intPlace(intNumSend))(1))
+                    End If
+                    Exit Do
+                Loop
+                If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 3, intDay)
+                intPlayerCount += 1 : If intPlayerCount >= udtLeague.intProGoalerInGame Then Exit For
+            Next
+            For intNumSend = intNumSend - 1 To 1 Step -1
+                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 2, intDay)
+            Next
+            If Not booPartial Then
+                If udtLeague.booSendToFarmMaxTrasactionDate = True And TradeDeadLine() = True Then GoTo TradeDeadLineReachedGoaler
+                For intNumSend = 1 To intPlaceNum(0)
+                    If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 2 Then
+                        If WaiverCheckPlayer(CShort(intPlace(intNumSend) + 10000)) = False And
+                                Overall(CShort(intPlace(intNumSend) + 10000)) <= udtLeague.intMaxFarmOvGoaler And
+                                udtGoaler(intPlace(intNumSend)).booCanPlayFarm = True And
+                               udtGoaler(intPlace(intNumSend)).booAutoRosterCanPlayFarm = True Then
+                            ' Same farm salary limit as skaters. The goalie is already at 2, so he
+                            ' simply stays scratched.
+                            If udtGoaler(intPlace(intNumSend))(1) > udtLeague.lngFarmMaxSalary And
+                                    udtLeague.lngFarmMaxSalary > 0 Then
+                                intPlayerSendByWaivers += 1
+                            Else
+                                PlayerStatus(CShort(intPlace(intNumSend) + 10000), 1, intDay)
+                                intMax = intMax + CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
+                                intMax = intMax - CInt(udtGoaler(intPlace(intNumSend))(1))
+                                Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " &
+                                    udtTeam(intTeam).strName & " was sent to farm.", TransactionType.SendToFarm)
+                            End If
+                        Else
+                            intPlayerSendByWaivers += 1
+                        End If
+                    End If
+                Next
+            End If
+TradeDeadLineReachedGoaler:
+            intPlayerCount = 0
+            ' Farm goalies are the highest ranked ones not in pro, up to intFarmGoalerInGame. The
+            ' loop below returns any others at 1 to 0.
+            For intNumSend = intPlaceNum(0) To 1 Step -1
+                If intNumSend = 0 Then Exit For
+                If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) > 1 Then
+                    If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 1, intDay)
+                    intPlayerCount += 1
+                End If
+                If intPlayerCount >= udtLeague.intFarmGoalerInGame Then Exit For
+            Next
+            For intNumSend = intNumSend - 1 To 1 Step -1
+                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 0, intDay)
+            Next
+            ' Warns when the scratched players who would need waivers, plus the pro dress count,
+            ' exceed intProPlayerLimit.
+            If intPlayerSendByWaivers + udtLeague.intProPlayerInGame > udtLeague.intProPlayerLimit Then _
+                MsgE(udtTeam(intTeam).strName & " have too many players in scratch " & vbNewLine &
+                "that can’t be sent to farm without being sent to waivers.",
+                     MessageBoxIcon.Exclamation)
+            If Not booPartial Then
+                Transaction("Auto Roster Function has been run for " & udtTeam(intTeam).strName & ".", TransactionType.Team)
+                If booVerbose Then MsgI("Auto Roster Function successful!", MessageBoxIcon.Information)
+            Else
+                Transaction("Auto Roster Partial Function has been run for " & udtTeam(intTeam).strName & ".",
+                    TransactionType.Team)
+                If booVerbose Then MsgI("Partial Auto Roster Function successful!", MessageBoxIcon.Information)
+            End If
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+End Module
