@@ -25,6 +25,112 @@ Partial Module MainFunction
             If udtLeague.booPlayOffStarted Or udtLeague.intProScheduleTotalDay = 0 Then
                 Return 0
             End If
+            lngPayroll = CUInt(PayrollPro(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+
+            ' The coach salary is added once, before the division, and only when the caller asks
+            ' for it and the pro coach option is on.
+            If booIncludeCoach = True And udtLeague.booProCoachDisabled = False Then
+
+                ' A coach ID of 0 means no coach. An ID pointing at an unused coach slot reports
+                ' GeneralError, but the players' total is still returned.
+                If udtTeam(intTeam).intCoachID <> 0 Then
+                    If udtCoach(udtTeam(intTeam).intCoachID).booUse = True Then
+                        lngPayroll += udtCoach(udtTeam(intTeam).intCoachID).lngSalary
+                    Else
+                        GeneralError()
+                    End If
+                End If
+            End If
+
+            If udtLeague.intProScheduleTotalDay <> 0 Then
+                ' The division gives a Double, and CInt rounds halves to even. For example,
+                ' 8,200,082 over 164 days is 50,000.5 and returns 50,000.
+                Return CInt(lngPayroll / udtLeague.intProScheduleTotalDay)
+            Else
+                Return 0
+            End If
+        Catch ex As Exception
+            ' Any exception returns 0, the same value as a team with no payroll, so callers cannot
+            ' tell the two apart.
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Daily farm payroll for one team: farm-roster salaries plus an optional farm coach. When the
+    ''' farm league is off but booPaidFarmEvenIfDesactivate is set, the cost is spread over the pro
+    ''' schedule instead.
+    ''' </summary>
+    Public Function ExpensePerDaysFarm(ByVal intTeam As Short, ByVal booIncludeCoach As Boolean, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
+        Try
+            Dim lngPayroll As UInt32
+            If intTeam < 1 Or intTeam > 100 Then
+                GeneralError()
+                Return 0
+            End If
+            If udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Return 0
+            End If
+            If udtLeague.booPlayOffStarted Then
+                Return 0
+            End If
+            ' These exits return 0 for every case with no farm pay or no usable day count, before
+            ' any roster slot is read.
+            If udtLeague.booFarm And udtLeague.intFarmScheduleTotalDay = 0 Then
+                Return 0
+            End If
+            If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate = False Then
+                Return 0
+            End If
+            If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate And udtLeague.intProScheduleTotalDay = 0 Then
+                Return 0
+            End If
+            lngPayroll = CUInt(PayrollFarm(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+
+            ' The farm coach slot and booFarmCoachDisabled are used here, independent of the pro
+            ' coach settings.
+            If booIncludeCoach = True And udtLeague.booFarmCoachDisabled = False Then
+                If udtTeam(intTeam).udtFarm.intCoachID <> 0 Then
+                    If udtCoach(udtTeam(intTeam).udtFarm.intCoachID).booUse = True Then
+                        lngPayroll += udtCoach(udtTeam(intTeam).udtFarm.intCoachID).lngSalary
+                    Else
+                        GeneralError()
+                    End If
+                End If
+            End If
+
+            ' Farm days are the divisor whenever they are positive. Pro days are used only when
+            ' the farm is off but still paid and farm days are not positive.
+            If udtLeague.intFarmScheduleTotalDay > 0 Then
+                Return CInt(lngPayroll / udtLeague.intFarmScheduleTotalDay)
+            Else
+                If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate And udtLeague.intProScheduleTotalDay > 0 Then
+                    Return CInt(lngPayroll / udtLeague.intProScheduleTotalDay)
+                Else
+                    Return 0
+                End If
+            End If
+        Catch ex As Exception
+            ' Any exception returns 0, the same value as a team with no farm payroll.
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
+
+
+    ''' <summary>
+    ''' Season payroll of the team's pro roster with the players, goalies and rules of ExpensePerDaysPro,
+    ''' without the coach and without dividing by the schedule.
+    ''' </summary>
+    Public Function PayrollPro(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
+        Try
+            Dim lngPayroll As UInt32
+            If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Return 0
+            End If
             Dim intCounter As Short
             ' Player slots run 1 to 10000 and goalie slots 1 to 1000, and slot 0 is never read. A
             ' slot counts only if it is in use, on this team and has intContract above 0.
@@ -161,65 +267,22 @@ Partial Module MainFunction
                     End If
                 End If
             Next intCounter
-
-            ' The coach salary is added once, before the division, and only when the caller asks
-            ' for it and the pro coach option is on.
-            If booIncludeCoach = True And udtLeague.booProCoachDisabled = False Then
-
-                ' A coach ID of 0 means no coach. An ID pointing at an unused coach slot reports
-                ' GeneralError, but the players' total is still returned.
-                If udtTeam(intTeam).intCoachID <> 0 Then
-                    If udtCoach(udtTeam(intTeam).intCoachID).booUse = True Then
-                        lngPayroll += udtCoach(udtTeam(intTeam).intCoachID).lngSalary
-                    Else
-                        GeneralError()
-                    End If
-                End If
-            End If
-
-            If udtLeague.intProScheduleTotalDay <> 0 Then
-                ' The division gives a Double, and CInt rounds halves to even. For example,
-                ' 8,200,082 over 164 days is 50,000.5 and returns 50,000.
-                Return CInt(lngPayroll / udtLeague.intProScheduleTotalDay)
-            Else
-                Return 0
-            End If
+            Return CInt(lngPayroll)
         Catch ex As Exception
-            ' Any exception returns 0, the same value as a team with no payroll, so callers cannot
-            ' tell the two apart.
             CatchError(ex)
             Return 0
         End Try
     End Function
 
     ''' <summary>
-    ''' Daily farm payroll for one team: farm-roster salaries plus an optional farm coach. When the
-    ''' farm league is off but booPaidFarmEvenIfDesactivate is set, the cost is spread over the pro
-    ''' schedule instead.
+    ''' Season payroll of the team's farm roster with the players, goalies and rules of ExpensePerDaysFarm,
+    ''' without the coach and without dividing by the schedule.
     ''' </summary>
-    Public Function ExpensePerDaysFarm(ByVal intTeam As Short, ByVal booIncludeCoach As Boolean, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
+    Public Function PayrollFarm(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
         Try
             Dim lngPayroll As UInt32
-            If intTeam < 1 Or intTeam > 100 Then
+            If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
                 GeneralError()
-                Return 0
-            End If
-            If udtTeam(intTeam).booUse = False Then
-                GeneralError()
-                Return 0
-            End If
-            If udtLeague.booPlayOffStarted Then
-                Return 0
-            End If
-            ' These exits return 0 for every case with no farm pay or no usable day count, before
-            ' any roster slot is read.
-            If udtLeague.booFarm And udtLeague.intFarmScheduleTotalDay = 0 Then
-                Return 0
-            End If
-            If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate = False Then
-                Return 0
-            End If
-            If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate And udtLeague.intProScheduleTotalDay = 0 Then
                 Return 0
             End If
             Dim intCounter As Short
@@ -354,37 +417,12 @@ Partial Module MainFunction
                     End If
                 End If
             Next intCounter
-
-            ' The farm coach slot and booFarmCoachDisabled are used here, independent of the pro
-            ' coach settings.
-            If booIncludeCoach = True And udtLeague.booFarmCoachDisabled = False Then
-                If udtTeam(intTeam).udtFarm.intCoachID <> 0 Then
-                    If udtCoach(udtTeam(intTeam).udtFarm.intCoachID).booUse = True Then
-                        lngPayroll += udtCoach(udtTeam(intTeam).udtFarm.intCoachID).lngSalary
-                    Else
-                        GeneralError()
-                    End If
-                End If
-            End If
-
-            ' Farm days are the divisor whenever they are positive. Pro days are used only when
-            ' the farm is off but still paid and farm days are not positive.
-            If udtLeague.intFarmScheduleTotalDay > 0 Then
-                Return CInt(lngPayroll / udtLeague.intFarmScheduleTotalDay)
-            Else
-                If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate And udtLeague.intProScheduleTotalDay > 0 Then
-                    Return CInt(lngPayroll / udtLeague.intProScheduleTotalDay)
-                Else
-                    Return 0
-                End If
-            End If
+            Return CInt(lngPayroll)
         Catch ex As Exception
-            ' Any exception returns 0, the same value as a team with no farm payroll.
             CatchError(ex)
             Return 0
         End Try
     End Function
-
 
     ''' <summary>
     ''' Counts schedule slots still marked in use where the team plays, home or away. It returns 0

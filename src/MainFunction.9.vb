@@ -224,6 +224,19 @@ Partial Module MainFunction
 
 #Region "Wait Screen"
 
+    Sub Wait(ByVal intValue As Integer)
+        ' Purpose: Shows the Wait Screen with its progress bar at intValue (0 to 100)
+        Try
+            ' When a command line is set, no wait form is opened.
+            If strCommandLine <> "" Then Exit Sub
+            frmWait.prgWait.Value = intValue
+            frmWait.Show()
+            frmWait.Refresh()
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
     Sub WaitUnload()
         ' Purpose: Used to unload the Wait Screen
         Try

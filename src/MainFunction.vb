@@ -478,4 +478,200 @@ TradeDeadLineReachedGoaler:
             CatchError(ex)
         End Try
     End Sub
+    ''' <summary>
+    ''' Sets the roster status of a skater (1 to 10000) or goalie (10001 to 11000) on game day intDay,
+    ''' or on every day when intDay is 100.
+    ''' </summary>
+    Public Sub PlayerStatus(ByVal intPlayer As Short, ByVal intStatus As Short, ByVal intDay As Short)
+        Try
+            Dim udtWho As TypeGoaler
+            If intPlayer > 0 And intPlayer <= 10000 Then
+                udtWho = udtPlayer(intPlayer)
+            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
+                udtWho = udtGoaler(intPlayer - IDNumber.Add)
+            Else
+                GeneralError()
+                Exit Sub
+            End If
+            If intDay = 100 Then
+                For intCount As Short = 1 To 10
+                    udtWho.intStatus(intCount) = intStatus
+                Next
+            Else
+                udtWho.intStatus(intDay) = intStatus
+            End If
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    ''' <summary>The overall rating of a skater (1 to 10000) or goalie (10001 to 11000).</summary>
+    Public Function Overall(ByVal intPlayer As Short) As Short
+        Try
+            If intPlayer > 0 And intPlayer <= 10000 Then Return udtPlayer(intPlayer).intOverall
+            If intPlayer > 10000 And intPlayer <= 11000 Then Return udtGoaler(intPlayer - IDNumber.Add).intOverall
+            GeneralError()
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+        Return 0
+    End Function
+
+    Public Sub ResetPlaceArray()
+        Array.Clear(intPlace, 0, intPlace.Length)
+        Array.Clear(intPlaceNum, 0, intPlaceNum.Length)
+    End Sub
+
+    ''' <summary>The salaries of the team's pro and farm coaches.</summary>
+    Public Function PayrollCoach(ByVal intTeam As Short) As Integer
+        Try
+            If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Return 0
+            End If
+            Dim lngPayroll As Long
+            For Each intCoachID As Short In {udtTeam(intTeam).intCoachID, udtTeam(intTeam).udtFarm.intCoachID}
+                If intCoachID <> 0 AndAlso udtCoach(intCoachID).booUse Then lngPayroll += udtCoach(intCoachID).lngSalary
+            Next
+            Return CInt(lngPayroll)
+        Catch ex As Exception
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>lngSalary(0) becomes the average of the contract's salaries, 1 to intContract.</summary>
+    Public Sub CalculatePlayerAverageSalary(ByVal intPlayer As Short)
+        Try
+            Dim udtWho As TypeGoaler
+            If intPlayer > 0 And intPlayer <= 10000 Then
+                udtWho = udtPlayer(intPlayer)
+            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
+                udtWho = udtGoaler(intPlayer - IDNumber.Add)
+            Else
+                GeneralError()
+                Exit Sub
+            End If
+            Dim lngTotal As Long
+            For intYear As Short = 1 To udtWho.intContract
+                lngTotal += udtWho.lngSalary(intYear)
+            Next
+            If udtWho.intContract > 0 Then udtWho.lngSalary(0) = CUInt(lngTotal / udtWho.intContract) Else udtWho.lngSalary(0) = 0
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Empties every slot of the team's pro and/or farm lines for intDay (every day at 100) that
+    ''' holds the skater intPlayer, or, for a goalie id (10001 to 11000), its goalie slots.
+    ''' </summary>
+    Public Sub WipePlayerFromTeamLines(ByVal intTeam As Short, ByVal intPlayer As Short, ByVal intDay As Short, ByVal booVerbose As Boolean, ByVal eType As WipePlayerFromTeamLinesType)
+        Try
+            If intTeam < 1 Or intTeam > 100 Or intPlayer < 1 Or intPlayer > 11000 OrElse udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Exit Sub
+            End If
+            Dim udtLines As New List(Of TypeLine)
+            For intCount As Short = 1 To 10
+                If intDay = intCount Or intDay = 100 Then
+                    If eType <> WipePlayerFromTeamLinesType.Farm Then udtLines.Add(udtTeam(intTeam).udtLine(intCount))
+                    If eType <> WipePlayerFromTeamLinesType.Pro Then udtLines.Add(udtTeam(intTeam).udtFarm.udtLine(intCount))
+                End If
+            Next
+            For Each udtName As TypeLine In udtLines
+                With udtName
+                    If intPlayer > 10000 Then
+                        Dim intGoaler As Short = CShort(intPlayer - IDNumber.Add)
+                        If .intStartGoaler = intGoaler Then .intStartGoaler = 0
+                        If .intBackUpGoaler = intGoaler Then .intBackUpGoaler = 0
+                        If .intThirdGoaler = intGoaler Then .intThirdGoaler = 0
+                    Else
+                        For Each aSlot As Array In New Array() {.intNormalTrio, .intNormalDuo, .intPPTrio, .intPPDuo, .intPKTrio, .intPKDuo, .int44Trio, .int44Duo,
+                                .intPK3Trio, .intPK3Duo, .intLastMinOffTrio, .intLastMinOffDuo, .intLastMinDefTrio, .intLastMinDefDuo,
+                                .intExtraForward, .intExtraDefense, .intPenaltyShot, .intOTForward, .intOTDefense}
+                            For intX As Integer = 0 To aSlot.GetUpperBound(0)
+                                If aSlot.Rank = 1 Then
+                                    If CShort(aSlot.GetValue(intX)) = intPlayer Then aSlot.SetValue(0S, intX)
+                                Else
+                                    For intY As Integer = 0 To aSlot.GetUpperBound(1)
+                                        If CShort(aSlot.GetValue(intX, intY)) = intPlayer Then aSlot.SetValue(0S, intX, intY)
+                                    Next
+                                End If
+                            Next
+                        Next
+                    End If
+                End With
+            Next
+            If booVerbose Then MsgI(If(intPlayer > 10000, udtGoaler(intPlayer - IDNumber.Add).strName, udtPlayer(intPlayer).strName) &
+                                    " was removed from the lines of " & udtTeam(intTeam).strName & ".", MessageBoxIcon.Information)
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    ''' <summary>Empties the team's pro or farm lines of game day intDay (every day at 100).</summary>
+    Public Sub WipeLines(ByVal intTeam As Short, ByVal intDay As Short, ByVal booPro As Boolean, ByVal booVerbose As Boolean, ByVal booVerboseTransaction As Boolean)
+        Try
+            If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
+                GeneralError()
+                Exit Sub
+            End If
+            For intCount As Short = 1 To 10
+                If intDay = intCount Or intDay = 100 Then
+                    If booPro Then udtTeam(intTeam).udtLine(intCount) = New TypeLine Else udtTeam(intTeam).udtFarm.udtLine(intCount) = New TypeLine
+                End If
+            Next
+            Dim strText As String = "Lines of " & If(booPro, udtTeam(intTeam).strName, udtTeam(intTeam).udtFarm.strName) & " were wiped."
+            If booVerbose Then MsgI(strText, MessageBoxIcon.Information)
+            If booVerboseTransaction Then Transaction(strText, TransactionType.Team)
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    Public Sub MoralePlayer(ByVal intPlayer As Short, ByVal sngChange As Single)
+        Try
+            If intPlayer > 0 And intPlayer <= 10000 Then
+                udtPlayer(intPlayer).sngMorale += sngChange
+            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
+                udtGoaler(intPlayer - IDNumber.Add).sngMorale += sngChange
+            Else
+                GeneralError()
+            End If
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    Public Sub MoraleTeam(ByVal intTeam As Short, ByVal booPro As Boolean, ByVal sngChange As Single)
+        Try
+            If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
+                GeneralError()
+            ElseIf booPro Then
+                udtTeam(intTeam).sngMorale += sngChange
+            Else
+                udtTeam(intTeam).udtFarm.sngMorale += sngChange
+            End If
+        Catch ex As Exception
+            CatchError(ex)
+        End Try
+    End Sub
+
+    ''' <summary>The team's skaters and goalies under contract.</summary>
+    Public Function NumberOfPlayerinTeam(ByVal intTeam As Short) As Short
+        Try
+            Dim intTotal As Short
+            For intCount As Short = 1 To 10000
+                If udtPlayer(intCount).booUse And udtPlayer(intCount).intTeam = intTeam And udtPlayer(intCount).intContract > 0 Then intTotal += 1S
+            Next
+            For intCount As Short = 1 To 1000
+                If udtGoaler(intCount).booUse And udtGoaler(intCount).intTeam = intTeam And udtGoaler(intCount).intContract > 0 Then intTotal += 1S
+            Next
+            Return intTotal
+        Catch ex As Exception
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
 End Module
