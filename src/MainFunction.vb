@@ -3,7 +3,7 @@ Option Strict On
 Imports LorneDor.ClientVariable
 Imports LorneDor.Variable
 
-Partial Module MainFunction
+Partial Public Module MainFunction
     ''' <summary>
     ''' Age in whole years at the league reference date, or at the current date when none is set.
     ''' </summary>
