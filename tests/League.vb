@@ -31,6 +31,42 @@ Public MustInherit Class League
         End Get
     End Property
 
+    ''' <summary>Rules of a small league: 20 dressed skaters and 2 goalies a side, season under way.</summary>
+    Protected Shared Sub SetRules()
+        With udtLeague
+            .booSeasonStarted = True : .booFarm = True : .intNextDay = 1
+            .intProScheduleTotalDay = 82 : .intFarmScheduleTotalDay = 82
+            .intProPlayerInGame = 20 : .intFarmPlayerInGame = 20
+            .intProGoalerInGame = 2 : .intFarmGoalerInGame = 2
+            .intProPlayerLimit = 30 : .intFarmPlayerLimit = 30
+            .intMaximumPlayerPerTeam = 60
+            .intProMinC = 4 : .intProMinLW = 4 : .intProMinRW = 4 : .intProMinD = 6 : .intProMinForward = 12
+            .intFarmMinC = 3 : .intFarmMinLW = 3 : .intFarmMinRW = 3 : .intFarmMinD = 5 : .intFarmMinForward = 9
+            .intMaxFarmOv = 99 : .intMaxFarmOvGoaler = 99
+            .lngMinimumSalary = 500000 : .lngMaxSalary = 50000000
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Team intTeam with intCount skaters from index intFirst, positions C, LW, RW, D in turn and
+    ''' overall 50 up in that order, and four goalies from intFirstGoaler rated 60, 65, 70, 75.
+    ''' </summary>
+    Protected Shared Sub AddSquad(intTeam As Short, intFirst As Short, intCount As Short, intFirstGoaler As Short, Optional intStatus As Short = 0)
+        AddTeam(intTeam)
+        For intCounter As Short = 0S To CShort(intCount - 1)
+            AddPlayer(intFirst + intCounter, intTeam, intCounter Mod 4 + 1, 50S + intCounter, intStatus)
+        Next
+        For intCounter As Short = 0S To 3S
+            AddGoaler(intFirstGoaler + intCounter, intTeam, 60S + intCounter * 5S, intStatus)
+        Next
+    End Sub
+
+    ''' <summary>How many of the team's skaters (or goalies) have status intStatus on day 1.</summary>
+    Protected Shared Function CountStatus(intTeam As Short, intStatus As Short, Optional booGoaler As Boolean = False) As Integer
+        If booGoaler Then Return udtGoaler.Where(Function(g) g.booUse AndAlso g.intTeam = intTeam AndAlso g.intStatus(1) = intStatus).Count()
+        Return udtPlayer.Where(Function(p) p.booUse AndAlso p.intTeam = intTeam AndAlso p.intStatus(1) = intStatus).Count()
+    End Function
+
     ''' <summary>Team intTeam in use, with its number and names.</summary>
     Protected Shared Sub AddTeam(intTeam As Short)
         udtTeam(intTeam).booUse = True
