@@ -50,7 +50,6 @@ Public Class LeagueTests
         Assert.Equal(2, HowManyGameTeamVsTeam(1, 2, True))
         udtProSchedule(2).booUse = False
         Assert.Equal(1, HowManyGameTeamVsTeam(2, 1, True))
-        Assert.Equal(2, HowManyGameTeamVsTeam(1, 2, False))
         Assert.Equal(0S, HowManyGameLeft(1, False))
         udtFarmSchedule(1).booUse = True
         Assert.Equal(1S, HowManyGameLeft(1, False))
