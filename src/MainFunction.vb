@@ -484,15 +484,8 @@ TradeDeadLineReachedGoaler:
     ''' </summary>
     Public Sub PlayerStatus(ByVal intPlayer As Short, ByVal intStatus As Short, ByVal intDay As Short)
         Try
-            Dim udtWho As TypeGoaler
-            If intPlayer > 0 And intPlayer <= 10000 Then
-                udtWho = udtPlayer(intPlayer)
-            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
-                udtWho = udtGoaler(intPlayer - IDNumber.Add)
-            Else
-                GeneralError()
-                Exit Sub
-            End If
+            Dim udtWho As TypeGoaler = PlayerRecord(intPlayer)
+            If udtWho Is Nothing Then Exit Sub
             If intDay = 100 Then
                 For intCount As Short = 1 To 10
                     udtWho.intStatus(intCount) = intStatus
@@ -508,13 +501,20 @@ TradeDeadLineReachedGoaler:
     ''' <summary>The overall rating of a skater (1 to 10000) or goalie (10001 to 11000).</summary>
     Public Function Overall(ByVal intPlayer As Short) As Short
         Try
-            If intPlayer > 0 And intPlayer <= 10000 Then Return udtPlayer(intPlayer).intOverall
-            If intPlayer > 10000 And intPlayer <= 11000 Then Return udtGoaler(intPlayer - IDNumber.Add).intOverall
-            GeneralError()
+            Dim udtWho As TypeGoaler = PlayerRecord(intPlayer)
+            If udtWho IsNot Nothing Then Return udtWho.intOverall
         Catch ex As Exception
             CatchError(ex)
         End Try
         Return 0
+    End Function
+
+    ''' <summary>The record of a skater (1 to 10000) or goalie (10001 to 11000); any other id is a general error.</summary>
+    Private Function PlayerRecord(ByVal intPlayer As Short) As TypeGoaler
+        If intPlayer > 0 And intPlayer <= 10000 Then Return udtPlayer(intPlayer)
+        If intPlayer > 10000 And intPlayer <= 11000 Then Return udtGoaler(intPlayer - IDNumber.Add)
+        GeneralError()
+        Return Nothing
     End Function
 
     Public Sub ResetPlaceArray()
@@ -543,15 +543,8 @@ TradeDeadLineReachedGoaler:
     ''' <summary>lngSalary(0) becomes the average of the contract's salaries, 1 to intContract.</summary>
     Public Sub CalculatePlayerAverageSalary(ByVal intPlayer As Short)
         Try
-            Dim udtWho As TypeGoaler
-            If intPlayer > 0 And intPlayer <= 10000 Then
-                udtWho = udtPlayer(intPlayer)
-            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
-                udtWho = udtGoaler(intPlayer - IDNumber.Add)
-            Else
-                GeneralError()
-                Exit Sub
-            End If
+            Dim udtWho As TypeGoaler = PlayerRecord(intPlayer)
+            If udtWho Is Nothing Then Exit Sub
             Dim lngTotal As Long
             For intYear As Short = 1 To udtWho.intContract
                 lngTotal += udtWho.lngSalary(intYear)
@@ -632,13 +625,8 @@ TradeDeadLineReachedGoaler:
 
     Public Sub MoralePlayer(ByVal intPlayer As Short, ByVal sngChange As Single)
         Try
-            If intPlayer > 0 And intPlayer <= 10000 Then
-                udtPlayer(intPlayer).sngMorale += sngChange
-            ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
-                udtGoaler(intPlayer - IDNumber.Add).sngMorale += sngChange
-            Else
-                GeneralError()
-            End If
+            Dim udtWho As TypeGoaler = PlayerRecord(intPlayer)
+            If udtWho IsNot Nothing Then udtWho.sngMorale += sngChange
         Catch ex As Exception
             CatchError(ex)
         End Try

@@ -97,7 +97,11 @@ Public Class RosterTests
         udtTeam(1).udtLine(1).intNormalTrio(1, 1) = 32
         udtTeam(1).udtFarm.udtLine(1).intNormalTrio(1, 1) = 32
         udtPlayer(32).sngCondition = 50
+        udtTeam(1).udtLine(1).intStartGoaler = 4 : udtTeam(1).udtLine(1).intBackUpGoaler = 3
+        udtGoaler(4).sngCondition = 50
         Assert.False(CheckProRoster(1, 1, False, False, True))
+        Assert.Equal(0S, udtTeam(1).udtLine(1).intStartGoaler)
+        Assert.Equal(3S, udtTeam(1).udtLine(1).intBackUpGoaler)
         Assert.Contains("Player32 is injured or suspended or has no contract but he's on Pro Team!", Output)
         Assert.Contains("Not enough Defenseman available in Pro Team! 5 Dressed. 6 Required.", Output)
         Assert.Equal(0S, udtTeam(1).udtLine(1).intNormalTrio(1, 1))
@@ -156,6 +160,8 @@ Public Class RosterTests
         Assert.False(CheckRosterFull(101, 1))
         Assert.False(CheckCoach(True, 0, False))
         Assert.Equal(0S, ConferenceForTeam(True, 101))
-        Assert.Equal(6, Split(Output, "General Error!").Length - 1)
+        PlayerStatus(11001, 3, 1)
+        Assert.Equal(0S, Overall(0))
+        Assert.Equal(8, Split(Output, "General Error!").Length - 1)
     End Sub
 End Class
