@@ -70,7 +70,7 @@ Partial Module MainFunction
                     For j = 1 To 2
                         If .intNormalDuo(i, j) = 0 Then
                             CheckLinesFarmFullFarm = False
-                            strT = strT & "Normal line # " & i & " Defense #" & i & " is empty." & vbCrLf
+                            strT = strT & "Normal line # " & i & " Defense #" & j & " is empty." & vbCrLf
                         ElseIf udtPlayer(.intNormalDuo(i, j)).intStatus(intDay) <> 1 Or udtPlayer(.intNormalDuo(i, j)).intTeam <> intTeam Then
                             CheckLinesFarmFullFarm = False
                             strT = strT & udtPlayer(.intNormalDuo(i, j)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -193,7 +193,7 @@ Partial Module MainFunction
                     For j = 1 To 2
                         If .intPPDuo(i, j) = 0 Then
                             CheckLinesFarmFullFarm = False
-                            strT = strT & "PP line " & i & " Defense #" & i & " is empty." & vbCrLf
+                            strT = strT & "PP line " & i & " Defense #" & j & " is empty." & vbCrLf
                         ElseIf udtPlayer(.intPPDuo(i, j)).intStatus(intDay) <> 1 Or udtPlayer(.intPPDuo(i, j)).intTeam <> intTeam Then
                             CheckLinesFarmFullFarm = False
                             strT = strT & udtPlayer(.intPPDuo(i, j)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -219,7 +219,7 @@ Partial Module MainFunction
                         End If
                         If .intPKDuo(i, j) = 0 Then
                             CheckLinesFarmFullFarm = False
-                            strT = strT & "PK line " & i & " Defense #" & i & " is empty." & vbCrLf
+                            strT = strT & "PK line " & i & " Defense #" & j & " is empty." & vbCrLf
                         ElseIf udtPlayer(.intPKDuo(i, j)).intStatus(intDay) <> 1 Or udtPlayer(.intPKDuo(i, j)).intTeam <> intTeam Then
                             CheckLinesFarmFullFarm = False
                             strT = strT & udtPlayer(.intPKDuo(i, j)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -244,7 +244,7 @@ Partial Module MainFunction
                         End If
                         If .int44Duo(i, j) = 0 Then
                             CheckLinesFarmFullFarm = False
-                            strT = strT & "4 vs 4 line " & i & " Defense #" & i & " is empty." & vbCrLf
+                            strT = strT & "4 vs 4 line " & i & " Defense #" & j & " is empty." & vbCrLf
                         ElseIf udtPlayer(.int44Duo(i, j)).intStatus(intDay) <> 1 Or udtPlayer(.int44Duo(i, j)).intTeam <> intTeam Then
                             CheckLinesFarmFullFarm = False
                             strT = strT & udtPlayer(.int44Duo(i, j)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -258,7 +258,7 @@ Partial Module MainFunction
                         ' loop.
                         If .intPK3Duo(i, j) = 0 Then
                             CheckLinesFarmFullFarm = False
-                            strT = strT & "PK3 line " & i & " Defense #" & i & " is empty." & vbCrLf
+                            strT = strT & "PK3 line " & i & " Defense #" & j & " is empty." & vbCrLf
                         ElseIf udtPlayer(.intPK3Duo(i, j)).intStatus(intDay) <> 1 Or udtPlayer(.intPK3Duo(i, j)).intTeam <> intTeam Then
                             CheckLinesFarmFullFarm = False
                             strT = strT & udtPlayer(.intPK3Duo(i, j)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -274,7 +274,7 @@ Partial Module MainFunction
                     ' loop.
                     If .intPK3Trio(i, 1) = 0 Then
                         CheckLinesFarmFullFarm = False
-                        strT = strT & "PK3 line " & i & " " & strPosition(j) & " is empty." & vbCrLf
+                        strT = strT & "PK3 line " & i & " " & strPosition(1) & " is empty." & vbCrLf
                     ElseIf udtPlayer(.intPK3Trio(i, 1)).intStatus(intDay) <> 1 Or udtPlayer(.intPK3Trio(i, 1)).intTeam <> intTeam Then
                         CheckLinesFarmFullFarm = False
                         strT = strT & udtPlayer(.intPK3Trio(i, 1)).strName & " is not on Farm roster for this team." & vbCrLf
@@ -738,7 +738,7 @@ Partial Module MainFunction
                 If .intThirdGoaler = 0 Then
                 ElseIf udtGoaler(.intThirdGoaler).intStatus(intDay) <> 1 Or udtGoaler(.intThirdGoaler).intTeam <> intTeam Then
                     CheckLinesFarmFullFarm = False
-                    strT = strT & udtGoaler(.intThirdGoaler).strName & " is not on Pro roster for this team." & vbCrLf
+                    strT = strT & udtGoaler(.intThirdGoaler).strName & " is not on Farm roster for this team." & vbCrLf
                     .intThirdGoaler = 0
                 ElseIf udtGoaler(.intThirdGoaler).sngCondition + sngLowestRecoveryRate * (intDay - 1) < 95 Or udtGoaler(.intThirdGoaler).intSuspension >= intDay Then
                     CheckLinesFarmFullFarm = False
@@ -957,7 +957,7 @@ Partial Module MainFunction
                     strT = strT & "Team Wide Strategies Losing By #1 is incorrect." & vbCrLf
                 ElseIf .intCoachGoal(4) <= .intCoachGoal(3) Then
                     CheckLinesFarmFullFarm = False
-                    strT = strT & "Team Wide Strategies Losing By #1 is incorrect." & vbCrLf
+                    strT = strT & "Team Wide Strategies Losing By #2 is incorrect." & vbCrLf
                 End If
 
                 ' Two independent tests on the same value: the league minimum, then the 1 to 100

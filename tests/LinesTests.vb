@@ -134,6 +134,29 @@ Public Class LinesTests
     End Sub
 
     <Fact>
+    Public Sub CheckLinesFarmFullFarmNamesTheFaultySlot()
+        For intPlayer As Short = 1 To 20
+            PlayerStatus(intPlayer, 1, 100)
+        Next
+        For intGoaler As Short = 10001 To 10003
+            PlayerStatus(intGoaler, 1, 100)
+        Next
+        udtGoaler(3).intTeam = 2
+        udtLeague.intFarmGoalerInGame = 3
+        FillLines(udtTeam(1).udtFarm.udtLine(1))
+        With udtTeam(1).udtFarm.udtLine(1)
+            .intNormalDuo(3, 2) = 0 : .intPK3Trio(1, 1) = 0 : .intThirdGoaler = 3
+            .intCoachGoal(4) = 2
+        End With
+        Assert.False(CheckLinesFarmFullFarm(1, True, 1))
+        Assert.Contains("Normal line # 3 Defense #2 is empty.", Output)
+        Assert.Contains("PK3 line 1 C is empty.", Output)
+        Assert.Contains("Goalie3 is not on Farm roster for this team.", Output)
+        Assert.Contains("Team Wide Strategies Losing By #2 is incorrect.", Output)
+        Assert.Equal(0S, udtTeam(1).udtFarm.udtLine(1).intThirdGoaler)
+    End Sub
+
+    <Fact>
     Public Sub WipeAllLinesEmptiesEveryDay()
         FillLines(udtTeam(1).udtLine(3))
         FillLines(udtTeam(1).udtFarm.udtLine(10))
