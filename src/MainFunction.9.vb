@@ -231,7 +231,7 @@ Partial Module MainFunction
             If strCommandLine <> "" Then Exit Sub
             frmWait.prgWait.Value = intValue
             frmWait.Show()
-            frmWait.Refresh()
+            Application.DoEvents()
         Catch ex As Exception
             CatchError(ex)
         End Try
