@@ -25,7 +25,7 @@ Partial Module MainFunction
             If udtLeague.booPlayOffStarted Or udtLeague.intProScheduleTotalDay = 0 Then
                 Return 0
             End If
-            lngPayroll = CUInt(PayrollPro(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+            lngPayroll = PayrollProTotal(intTeam, intSalaryYearCheck, booSalaryCapCheck)
 
             ' The coach salary is added once, before the division, and only when the caller asks
             ' for it and the pro coach option is on.
@@ -87,7 +87,7 @@ Partial Module MainFunction
             If udtLeague.booFarm = False And udtLeague.booPaidFarmEvenIfDesactivate And udtLeague.intProScheduleTotalDay = 0 Then
                 Return 0
             End If
-            lngPayroll = CUInt(PayrollFarm(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+            lngPayroll = PayrollFarmTotal(intTeam, intSalaryYearCheck, booSalaryCapCheck)
 
             ' The farm coach slot and booFarmCoachDisabled are used here, independent of the pro
             ' coach settings.
@@ -126,104 +126,144 @@ Partial Module MainFunction
     ''' </summary>
     Public Function PayrollPro(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
         Try
-            Dim lngPayroll As UInt32
             If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
                 GeneralError()
                 Return 0
             End If
-            Dim intCounter As Short
-            ' Player slots run 1 to 10000 and goalie slots 1 to 1000, and slot 0 is never read. A
-            ' slot counts only if it is in use, on this team and has intContract above 0.
-            For intCounter = 1 To 10000
-                If udtPlayer(intCounter).booUse = True And udtPlayer(intCounter).intTeam = intTeam And udtPlayer(intCounter).intContract > 0 Then
-                    ' An intStatus(1) of 2 or more is the pro roster. A value of 1 or lower is the
-                    ' farm roster, and ExpensePerDaysFarm charges those players unless
-                    ' booProSalaryinFarm is set.
-                    If udtPlayer(intCounter).intStatus(1) >= 2 Then
+            Return CInt(PayrollProTotal(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+        Catch ex As Exception
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
 
-                        ' booExcludeFromPayroll is honoured only on the salary-cap path. The
-                        ' non-cap branch charges the salary regardless of it.
+    ''' <summary>The total behind PayrollPro; a negative running total throws, for the caller's Catch.</summary>
+    Private Function PayrollProTotal(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As UInt32
+        Dim lngPayroll As UInt32
+        Dim intCounter As Short
+        ' Player slots run 1 to 10000 and goalie slots 1 to 1000, and slot 0 is never read. A
+        ' slot counts only if it is in use, on this team and has intContract above 0.
+        For intCounter = 1 To 10000
+            If udtPlayer(intCounter).booUse = True And udtPlayer(intCounter).intTeam = intTeam And udtPlayer(intCounter).intContract > 0 Then
+                ' An intStatus(1) of 2 or more is the pro roster. A value of 1 or lower is the
+                ' farm roster, and ExpensePerDaysFarm charges those players unless
+                ' booProSalaryinFarm is set.
+                If udtPlayer(intCounter).intStatus(1) >= 2 Then
+
+                    ' booExcludeFromPayroll is honoured only on the salary-cap path. The
+                    ' non-cap branch charges the salary regardless of it.
+                    If booSalaryCapCheck = True Then
+                        ''So we are on Salary Cap
+                        If udtPlayer(intCounter).booExcludeFromPayroll = False Then
+                            ''Payroll rule
+                            ''Start with health
+                            If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                            ''Suspension
+
+                            If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                        Else
+                            'Exclude from Payroll
+                        End If
+                    Else
+                        'Not on salary cap
+                        If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                        ' Salary is added only when sngCondition reaches intInjuryPayroll,
+                        ' then taken back off while suspension payroll is on, so a healthy
+                        ' suspended player nets to zero. Keep the add before the subtract.
+                        If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                    End If
+
+                Else
+                    'Lower than 2
+                    If udtPlayer(intCounter).booProSalaryinFarm Then
+
+                        ' Farm-roster players reach this point only with booProSalaryinFarm
+                        ' set. Under the cap they count int1WayContractSalaryCapPct of salary,
+                        ' so 1,000,000 at 50 adds 500,000. Off the cap they count full salary.
                         If booSalaryCapCheck = True Then
                             ''So we are on Salary Cap
                             If udtPlayer(intCounter).booExcludeFromPayroll = False Then
                                 ''Payroll rule
-                                ''Start with health
-                                If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                                ''Suspension
+                                If udtLeague.boo1WayContractSalaryCapLeagueMinimumSalary = False Then
+                                    'Start with health
+                                    If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(lngPayroll + CLng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
+                                    'Suspension
+                                    If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
+                                Else
+                                    ''So we are counting as league minimum
+                                    Dim intConvert As Single
+                                    'Start with health
+                                    intConvert = CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
+                                    ' In league-minimum mode only the part above
+                                    ' lngBuriedContract counts, floored at zero. A salary of
+                                    ' 1,500,000 with 1,000,000 buried adds 500,000, while
+                                    ' 900,000 adds nothing.
+                                    If intConvert < 0 Then intConvert = 0
+                                    ' The sum passes through Single, which holds whole numbers
+                                    ' exactly only up to 16,777,216. Above that the total is
+                                    ' rounded to a value Single can hold.
+                                    If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
+                                    'Suspension
+                                    If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
 
-                                If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                                End If
                             Else
                                 'Exclude from Payroll
                             End If
                         Else
                             'Not on salary cap
                             If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                            ' Salary is added only when sngCondition reaches intInjuryPayroll,
-                            ' then taken back off while suspension payroll is on, so a healthy
-                            ' suspended player nets to zero. Keep the add before the subtract.
                             If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                        End If
-
-                    Else
-                        'Lower than 2
-                        If udtPlayer(intCounter).booProSalaryinFarm Then
-
-                            ' Farm-roster players reach this point only with booProSalaryinFarm
-                            ' set. Under the cap they count int1WayContractSalaryCapPct of salary,
-                            ' so 1,000,000 at 50 adds 500,000. Off the cap they count full salary.
-                            If booSalaryCapCheck = True Then
-                                ''So we are on Salary Cap
-                                If udtPlayer(intCounter).booExcludeFromPayroll = False Then
-                                    ''Payroll rule
-                                    If udtLeague.boo1WayContractSalaryCapLeagueMinimumSalary = False Then
-                                        'Start with health
-                                        If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(lngPayroll + CLng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
-                                        'Suspension
-                                        If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
-                                    Else
-                                        ''So we are counting as league minimum
-                                        Dim intConvert As Single
-                                        'Start with health
-                                        intConvert = CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
-                                        ' In league-minimum mode only the part above
-                                        ' lngBuriedContract counts, floored at zero. A salary of
-                                        ' 1,500,000 with 1,000,000 buried adds 500,000, while
-                                        ' 900,000 adds nothing.
-                                        If intConvert < 0 Then intConvert = 0
-                                        ' The sum passes through Single, which holds whole numbers
-                                        ' exactly only up to 16,777,216. Above that the total is
-                                        ' rounded to a value Single can hold.
-                                        If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
-                                        'Suspension
-                                        If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
-
-                                    End If
-                                Else
-                                    'Exclude from Payroll
-                                End If
-                            Else
-                                'Not on salary cap
-                                If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                                If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                            End If
                         End If
                     End If
                 End If
-            Next intCounter
+            End If
+        Next intCounter
 
-            ' Goalies follow the same roster, cap, health and suspension rules as players.
-            For intCounter = 1 To 1000
-                If udtGoaler(intCounter).booUse = True And udtGoaler(intCounter).intTeam = intTeam And udtGoaler(intCounter).intContract > 0 Then
-                    If udtGoaler(intCounter).intStatus(1) >= 2 Then
+        ' Goalies follow the same roster, cap, health and suspension rules as players.
+        For intCounter = 1 To 1000
+            If udtGoaler(intCounter).booUse = True And udtGoaler(intCounter).intTeam = intTeam And udtGoaler(intCounter).intContract > 0 Then
+                If udtGoaler(intCounter).intStatus(1) >= 2 Then
 
+                    If booSalaryCapCheck = True Then
+                        ''So we are on Salary Cap
+                        If udtGoaler(intCounter).booExcludeFromPayroll = False Then
+                            ''Payroll rule
+                            'Start with health
+                            If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                            'Suspension
+                            If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                        Else
+                            'Exclude from Payroll
+                        End If
+                    Else
+                        'Not on salary cap
+                        If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                        If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                    End If
+
+                Else
+                    'Lower than 2
+                    If udtGoaler(intCounter).booProSalaryinFarm Then
                         If booSalaryCapCheck = True Then
                             ''So we are on Salary Cap
                             If udtGoaler(intCounter).booExcludeFromPayroll = False Then
                                 ''Payroll rule
-                                'Start with health
-                                If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
-                                'Suspension
-                                If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                                If udtLeague.boo1WayContractSalaryCapLeagueMinimumSalary = False Then
+                                    'Start with health
+                                    If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(lngPayroll + CLng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
+                                    'Suspension
+                                    If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
+                                Else
+                                    ''So we are counting as league minimum
+                                    Dim intConvert As Single
+                                    'Start with health
+                                    intConvert = CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
+                                    If intConvert < 0 Then intConvert = 0
+                                    If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
+                                    'Suspension
+                                    If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
+                                End If
                             Else
                                 'Exclude from Payroll
                             End If
@@ -232,46 +272,11 @@ Partial Module MainFunction
                             If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
                             If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
                         End If
-
-                    Else
-                        'Lower than 2
-                        If udtGoaler(intCounter).booProSalaryinFarm Then
-                            If booSalaryCapCheck = True Then
-                                ''So we are on Salary Cap
-                                If udtGoaler(intCounter).booExcludeFromPayroll = False Then
-                                    ''Payroll rule
-                                    If udtLeague.boo1WayContractSalaryCapLeagueMinimumSalary = False Then
-                                        'Start with health
-                                        If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(lngPayroll + CLng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
-                                        'Suspension
-                                        If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
-                                    Else
-                                        ''So we are counting as league minimum
-                                        Dim intConvert As Single
-                                        'Start with health
-                                        intConvert = CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
-                                        If intConvert < 0 Then intConvert = 0
-                                        If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
-                                        'Suspension
-                                        If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
-                                    End If
-                                Else
-                                    'Exclude from Payroll
-                                End If
-                            Else
-                                'Not on salary cap
-                                If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
-                                If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
-                            End If
-                        End If
                     End If
                 End If
-            Next intCounter
-            Return CInt(lngPayroll)
-        Catch ex As Exception
-            CatchError(ex)
-            Return 0
-        End Try
+            End If
+        Next intCounter
+        Return lngPayroll
     End Function
 
     ''' <summary>
@@ -280,72 +285,56 @@ Partial Module MainFunction
     ''' </summary>
     Public Function PayrollFarm(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As Integer
         Try
-            Dim lngPayroll As UInt32
             If intTeam < 1 Or intTeam > 100 OrElse udtTeam(intTeam).booUse = False Then
                 GeneralError()
                 Return 0
             End If
-            Dim intCounter As Short
-            For intCounter = 1 To 10000
-                If udtPlayer(intCounter).booUse = True And udtPlayer(intCounter).intTeam = intTeam Then
-                    ' The farm roster is intStatus(1) of 1 or lower, the complement of the
-                    ' pro-roster test in ExpensePerDaysPro.
-                    If udtPlayer(intCounter).intStatus(1) <= 1 And udtPlayer(intCounter).intContract > 0 Then
+            Return CInt(PayrollFarmTotal(intTeam, intSalaryYearCheck, booSalaryCapCheck))
+        Catch ex As Exception
+            CatchError(ex)
+            Return 0
+        End Try
+    End Function
 
-                        If booSalaryCapCheck = True Then
-                            ''So we are on Salary Cap
-                            If udtPlayer(intCounter).booExcludeFromPayroll = False Then
-                                ''Payroll rule
-                                'Start with health
-                                If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
-                                    ' A zero intFarmPlayerPayAsProAfterXGame turns this rule off;
-                                    ' without the <> 0 test any count of zero or more would pass.
-                                    ' With a limit of 10, a farm player with 12 pro games is
-                                    ' charged full salary. This test comes before the
-                                    ' booProSalaryinFarm check, so it applies whatever that flag
-                                    ' holds.
-                                    If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
-                                        lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                                    Else
-                                        If udtPlayer(intCounter).booProSalaryinFarm = False Then
-                                            ' The farm share is salary times intFarmSalaryPct over
-                                            ' 100, so 500,000 at 20 adds 100,000. Players with
-                                            ' booProSalaryinFarm set are skipped here because
-                                            ' ExpensePerDaysPro charges them.
-                                            lngPayroll = CUInt(CSng(lngPayroll) + CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
-                                        End If
-                                    End If
-                                End If
-                                'Suspension
-                                If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
-                                    ' Suspension uses the same split as the health step, so the
-                                    ' same amount comes back off. Keep the add before the
-                                    ' subtract.
-                                    If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
-                                        lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
-                                    Else
-                                        If udtPlayer(intCounter).booProSalaryinFarm = False Then
-                                            lngPayroll = CUInt(CSng(lngPayroll) - CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
-                                        End If
-                                    End If
-                                End If
-                            Else
-                                'Exclude from Payroll
-                            End If
-                        Else
-                            'Not on salary cap
+    ''' <summary>The total behind PayrollFarm; a negative running total throws, for the caller's Catch.</summary>
+    Private Function PayrollFarmTotal(ByVal intTeam As Short, ByVal intSalaryYearCheck As Short, ByVal booSalaryCapCheck As Boolean) As UInt32
+        Dim lngPayroll As UInt32
+        Dim intCounter As Short
+        For intCounter = 1 To 10000
+            If udtPlayer(intCounter).booUse = True And udtPlayer(intCounter).intTeam = intTeam Then
+                ' The farm roster is intStatus(1) of 1 or lower, the complement of the
+                ' pro-roster test in ExpensePerDaysPro.
+                If udtPlayer(intCounter).intStatus(1) <= 1 And udtPlayer(intCounter).intContract > 0 Then
+
+                    If booSalaryCapCheck = True Then
+                        ''So we are on Salary Cap
+                        If udtPlayer(intCounter).booExcludeFromPayroll = False Then
+                            ''Payroll rule
+                            'Start with health
                             If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
-                                ' Off the cap, the games-played and booProSalaryinFarm rules still
-                                ' apply, but booExcludeFromPayroll is ignored.
+                                ' A zero intFarmPlayerPayAsProAfterXGame turns this rule off;
+                                ' without the <> 0 test any count of zero or more would pass.
+                                ' With a limit of 10, a farm player with 12 pro games is
+                                ' charged full salary. This test comes before the
+                                ' booProSalaryinFarm check, so it applies whatever that flag
+                                ' holds.
                                 If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
                                     lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
                                 Else
                                     If udtPlayer(intCounter).booProSalaryinFarm = False Then
+                                        ' The farm share is salary times intFarmSalaryPct over
+                                        ' 100, so 500,000 at 20 adds 100,000. Players with
+                                        ' booProSalaryinFarm set are skipped here because
+                                        ' ExpensePerDaysPro charges them.
                                         lngPayroll = CUInt(CSng(lngPayroll) + CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
                                     End If
                                 End If
                             End If
+                            'Suspension
                             If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
+                                ' Suspension uses the same split as the health step, so the
+                                ' same amount comes back off. Keep the add before the
+                                ' subtract.
                                 If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
                                     lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
                                 Else
@@ -354,46 +343,47 @@ Partial Module MainFunction
                                     End If
                                 End If
                             End If
-                        End If
-
-                    End If
-                End If
-            Next intCounter
-
-            ' Goalies follow the same farm rules as players.
-            For intCounter = 1 To 1000
-                If udtGoaler(intCounter).booUse = True And udtGoaler(intCounter).intTeam = intTeam Then
-                    If udtGoaler(intCounter).intStatus(1) <= 1 And udtGoaler(intCounter).intContract > 0 Then
-
-                        If booSalaryCapCheck = True Then
-                            ''So we are on Salary Cap
-                            If udtGoaler(intCounter).booExcludeFromPayroll = False Then
-                                ''Payroll rule
-                                'Start with health
-                                If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
-                                    If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
-                                        lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
-                                    Else
-                                        If udtGoaler(intCounter).booProSalaryinFarm = False Then
-                                            lngPayroll = CUInt(CSng(lngPayroll) + CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
-                                        End If
-                                    End If
-                                End If
-                                'Suspension
-                                If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
-                                    If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
-                                        lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
-                                    Else
-                                        If udtGoaler(intCounter).booProSalaryinFarm = False Then
-                                            lngPayroll = CUInt(CSng(lngPayroll) - CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
-                                        End If
-                                    End If
-                                End If
-                            Else
-                                'Exclude from Payroll
-                            End If
                         Else
-                            'Not on salary cap
+                            'Exclude from Payroll
+                        End If
+                    Else
+                        'Not on salary cap
+                        If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
+                            ' Off the cap, the games-played and booProSalaryinFarm rules still
+                            ' apply, but booExcludeFromPayroll is ignored.
+                            If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
+                                lngPayroll += udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                            Else
+                                If udtPlayer(intCounter).booProSalaryinFarm = False Then
+                                    lngPayroll = CUInt(CSng(lngPayroll) + CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
+                                End If
+                            End If
+                        End If
+                        If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
+                            If udtPlayer(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
+                                lngPayroll -= udtPlayer(intCounter).lngSalary(intSalaryYearCheck)
+                            Else
+                                If udtPlayer(intCounter).booProSalaryinFarm = False Then
+                                    lngPayroll = CUInt(CSng(lngPayroll) - CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
+                                End If
+                            End If
+                        End If
+                    End If
+
+                End If
+            End If
+        Next intCounter
+
+        ' Goalies follow the same farm rules as players.
+        For intCounter = 1 To 1000
+            If udtGoaler(intCounter).booUse = True And udtGoaler(intCounter).intTeam = intTeam Then
+                If udtGoaler(intCounter).intStatus(1) <= 1 And udtGoaler(intCounter).intContract > 0 Then
+
+                    If booSalaryCapCheck = True Then
+                        ''So we are on Salary Cap
+                        If udtGoaler(intCounter).booExcludeFromPayroll = False Then
+                            ''Payroll rule
+                            'Start with health
                             If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
                                 If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
                                     lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
@@ -403,6 +393,7 @@ Partial Module MainFunction
                                     End If
                                 End If
                             End If
+                            'Suspension
                             If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
                                 If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
                                     lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
@@ -412,16 +403,35 @@ Partial Module MainFunction
                                     End If
                                 End If
                             End If
+                        Else
+                            'Exclude from Payroll
                         End If
-
+                    Else
+                        'Not on salary cap
+                        If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then
+                            If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
+                                lngPayroll += udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                            Else
+                                If udtGoaler(intCounter).booProSalaryinFarm = False Then
+                                    lngPayroll = CUInt(CSng(lngPayroll) + CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
+                                End If
+                            End If
+                        End If
+                        If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then
+                            If udtGoaler(intCounter).intProGP(0) >= udtLeague.intFarmPlayerPayAsProAfterXGame And udtLeague.intFarmPlayerPayAsProAfterXGame <> 0 Then
+                                lngPayroll -= udtGoaler(intCounter).lngSalary(intSalaryYearCheck)
+                            Else
+                                If udtGoaler(intCounter).booProSalaryinFarm = False Then
+                                    lngPayroll = CUInt(CSng(lngPayroll) - CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck) * (udtLeague.intFarmSalaryPct / 100)))
+                                End If
+                            End If
+                        End If
                     End If
+
                 End If
-            Next intCounter
-            Return CInt(lngPayroll)
-        Catch ex As Exception
-            CatchError(ex)
-            Return 0
-        End Try
+            End If
+        Next intCounter
+        Return lngPayroll
     End Function
 
     ''' <summary>

@@ -44,6 +44,11 @@ Public Class PayrollTests
         Assert.Equal(40000, ExpensePerDaysPro(1, False, 1, False))
         udtLeague.boo1WayContractSalaryCapLeagueMinimumSalary = True : udtLeague.lngBuriedContract = 1230000
         Assert.Equal(25000, ExpensePerDaysPro(1, False, 1, True))
+        ' An injured player who is also suspended takes the total below zero: the whole team costs 0.
+        udtPlayer(1).sngCondition = 80 : udtPlayer(1).intSuspension = 3
+        udtCoach(3).booUse = True : udtCoach(3).lngSalary = 410000 : udtTeam(1).intCoachID = 3
+        Assert.Equal(0, ExpensePerDaysPro(1, True, 1, True))
+        Assert.Contains("Error : ", Output)
     End Sub
 
     <Fact>
