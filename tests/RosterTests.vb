@@ -154,14 +154,25 @@ Public Class RosterTests
     End Sub
 
     <Fact>
-    Public Sub ABadTeamNumberIsAGeneralError()
+    Public Sub ABadTeamNumberGivesTheFailureValueAndAGeneralError()
         AutoRoster(0, 1, True)
         AutoRosterFarmOnly(101, 1, True)
+        CheckTeamPlayerNumber(0, 1)
         Assert.False(CheckRosterFull(101, 1))
         Assert.False(CheckCoach(True, 0, False))
+        Assert.False(CheckLines(0, False, 1))
+        Assert.False(CheckLinesFarm(101, False, 1))
+        Assert.False(CheckLinesFarmFullFarm(2, False, 1))
+        Assert.False(CheckSalaryCap(0, False, False))
+        Assert.False(WaiverShowInterest(1, 101, False))
         Assert.Equal(0S, ConferenceForTeam(True, 101))
+        Assert.Equal(0, ExpensePerDaysPro(0, True, 1, True))
+        Assert.Equal(0, ExpensePerDaysFarm(101, True, 1, True))
+        Assert.Equal(0S, HowManyGameLeft(0, True))
+        Assert.Equal(0, HowManyGameTeamVsTeam(1, 2, True))
         PlayerStatus(11001, 3, 1)
         Assert.Equal(0S, Overall(0))
-        Assert.Equal(8, Split(Output, "General Error!").Length - 1)
+        Assert.Equal(18, Split(Output, "General Error!").Length - 1)
+        Assert.Empty(strTransaction)
     End Sub
 End Class
