@@ -51,24 +51,25 @@ Public Class LinesTests
         End With
     End Sub
 
-    Private Shared Sub DressProLines()
+    ''' <summary>Skaters 1 to 20 and goalies 1 and 2 at intStatus, in valid lines of day 1.</summary>
+    Private Shared Sub DressLines(intStatus As Short, udtLines As TypeLine)
         For intPlayer As Short = 1 To 20
-            PlayerStatus(intPlayer, 3, 100)
+            PlayerStatus(intPlayer, intStatus, 100)
         Next
-        PlayerStatus(10001, 3, 100) : PlayerStatus(10002, 3, 100)
-        FillLines(udtTeam(1).udtLine(1))
+        PlayerStatus(10001, intStatus, 100) : PlayerStatus(10002, intStatus, 100)
+        FillLines(udtLines)
     End Sub
 
     <Fact>
     Public Sub CheckLinesPassesAValidLineUp()
-        DressProLines()
+        DressLines(3, udtTeam(1).udtLine(1))
         Assert.True(CheckLines(1, True, 1))
         Assert.Equal("Lines are perfect!" & Environment.NewLine, Output)
     End Sub
 
     <Fact>
     Public Sub CheckLinesReportsADuplicatePlayer()
-        DressProLines()
+        DressLines(3, udtTeam(1).udtLine(1))
         udtTeam(1).udtLine(1).intNormalTrio(2, 2) = 4
         Assert.False(CheckLines(1, False, 1, True))
         Assert.Contains(strTransaction, Function(s) s.Contains("Player4 is used twice in Normal line #2"))
@@ -76,7 +77,7 @@ Public Class LinesTests
 
     <Fact>
     Public Sub CheckLinesWipesAnInjuredPlayerAndClearsAGoalie()
-        DressProLines()
+        DressLines(3, udtTeam(1).udtLine(1))
         FillLines(udtTeam(1).udtLine(2))
         udtPlayer(5).sngCondition = 80
         udtGoaler(2).intTeam = 2
@@ -103,11 +104,7 @@ Public Class LinesTests
     <Fact>
     Public Sub CheckLinesFarmPassesAValidFarmLineUp()
         udtLeague.intFarmPlayerInGame = 21
-        For intPlayer As Short = 1 To 20
-            PlayerStatus(intPlayer, ePlayerStatus.Dress, 100)
-        Next
-        PlayerStatus(10001, 1, 100) : PlayerStatus(10002, 1, 100)
-        FillLines(udtTeam(1).udtFarm.udtLine(1))
+        DressLines(ePlayerStatus.Dress, udtTeam(1).udtFarm.udtLine(1))
         Assert.True(CheckLinesFarm(1, True, 1))
         udtPlayer(3).intTeam = 2
         Assert.False(CheckLinesFarm(1, False, 1, True))
@@ -117,11 +114,7 @@ Public Class LinesTests
 
     <Fact>
     Public Sub CheckLinesFarmHandsAFullFarmToCheckLinesFarmFullFarm()
-        For intPlayer As Short = 1 To 20
-            PlayerStatus(intPlayer, 1, 100)
-        Next
-        PlayerStatus(10001, 1, 100) : PlayerStatus(10002, 1, 100)
-        FillLines(udtTeam(1).udtFarm.udtLine(1))
+        DressLines(ePlayerStatus.Dress, udtTeam(1).udtFarm.udtLine(1))
         udtTeam(1).udtFarm.udtLine(1).intNormalTrio(4, 1) = 0
         ' Without a full farm an empty slot is allowed; a full farm must fill it.
         Assert.True(CheckLinesFarm(1, False, 1))
@@ -135,15 +128,10 @@ Public Class LinesTests
 
     <Fact>
     Public Sub CheckLinesFarmFullFarmNamesTheFaultySlot()
-        For intPlayer As Short = 1 To 20
-            PlayerStatus(intPlayer, 1, 100)
-        Next
-        For intGoaler As Short = 10001 To 10003
-            PlayerStatus(intGoaler, 1, 100)
-        Next
+        DressLines(ePlayerStatus.Dress, udtTeam(1).udtFarm.udtLine(1))
+        PlayerStatus(10003, 1, 100)
         udtGoaler(3).intTeam = 2
         udtLeague.intFarmGoalerInGame = 3
-        FillLines(udtTeam(1).udtFarm.udtLine(1))
         With udtTeam(1).udtFarm.udtLine(1)
             .intNormalDuo(3, 2) = 0 : .intPK3Trio(1, 1) = 0 : .intThirdGoaler = 3
             .intCoachGoal(4) = 2
