@@ -384,10 +384,9 @@ TradeDeadLineReached:
             intPlayerCount = 0
             For intNumSend = intPlaceNum(0) To 1 Step -1
                 Do
-                    ' If every remaining goalie is skipped, the whole routine ends here. No farm
-                    ' goalies are set, no waiver warning is shown and no run transaction is
-                    ' logged.
-                    If intNumSend = 0 Then Exit Sub
+                    ' If every remaining goalie is skipped, the pass ends with no pro goalie and
+                    ' the farm goalies are still set.
+                    If intNumSend = 0 Then Exit For
                     If udtGoaler(intPlace(intNumSend)).intStatus(intDay) < 2 Then
                         If udtLeague.intSalaryCap = 1 Or udtLeague.intSalaryCap = 3 Or udtLeague.intSalaryCap = 4 Or udtLeague.intSalaryCap = 6 Then
                             If intMax + udtGoaler(intPlace(intNumSend))(1) > udtLeague.lngSalaryCapValue Then

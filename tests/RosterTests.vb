@@ -44,10 +44,17 @@ Public Class RosterTests
         udtLeague.intSalaryCap = 3
         udtLeague.lngSalaryCapValue = 25000000
         udtPlayer(32).lngSalary(1) = 30000000
+        ' Every goalie is over the cap too: none goes up, and the farm goalies are still set.
+        For intGoaler As Integer = 1 To 4
+            udtGoaler(intGoaler).lngSalary(1) = 10000000
+        Next
         AutoRoster(1, 1, False)
         Assert.Equal(1S, udtPlayer(32).intStatus(1))
         Assert.Equal(3S, udtPlayer(31).intStatus(1))
         Assert.Equal(20, CountStatus(1, 3))
+        Assert.Equal(0, CountStatus(1, 3, True))
+        Assert.Equal(2, CountStatus(1, 1, True))
+        Assert.Equal("Team : Auto Roster Function has been run for Team1.", strTransaction.Last())
     End Sub
 
     <Fact>
