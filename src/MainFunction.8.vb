@@ -527,14 +527,16 @@ Partial Module MainFunction
                     Return 0
                 End If
                 For intCounter = 1 To 5000
-                    If udtFarmSchedule(intCounter).intHomeTeam = intTeam1 Then
-                        If udtFarmSchedule(intCounter).intVisitorTeam = intTeam2 Then
-                            HowManyGameTeamVsTeam += 1
+                    If udtFarmSchedule(intCounter).booUse = True Then
+                        If udtFarmSchedule(intCounter).intHomeTeam = intTeam1 Then
+                            If udtFarmSchedule(intCounter).intVisitorTeam = intTeam2 Then
+                                HowManyGameTeamVsTeam += 1
+                            End If
                         End If
-                    End If
-                    If udtFarmSchedule(intCounter).intVisitorTeam = intTeam1 Then
-                        If udtFarmSchedule(intCounter).intHomeTeam = intTeam2 Then
-                            HowManyGameTeamVsTeam += 1
+                        If udtFarmSchedule(intCounter).intVisitorTeam = intTeam1 Then
+                            If udtFarmSchedule(intCounter).intHomeTeam = intTeam2 Then
+                                HowManyGameTeamVsTeam += 1
+                            End If
                         End If
                     End If
                 Next intCounter

@@ -53,6 +53,7 @@ Public Class LeagueTests
         Assert.Equal(0S, HowManyGameLeft(1, False))
         udtFarmSchedule(1).booUse = True
         Assert.Equal(1S, HowManyGameLeft(1, False))
+        Assert.Equal(1, HowManyGameTeamVsTeam(1, 2, False))
     End Sub
 
     <Fact>
