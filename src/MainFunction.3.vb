@@ -147,9 +147,7 @@ Partial Module MainFunction
                         strError = strError & udtPlayer(.intNormalDuo(1, 2)).strName & " is used twice in normal lines 1 and 2." & vbNewLine
                     End If
 
-                End If
-
-                If udtLeague.booBlockPlayerFromPlayingLines12 = True Or udtLeague.booBlockPlayerFromPlayingLines123 = True Then
+                ElseIf udtLeague.booBlockPlayerFromPlayingLines123 = True Then
 
                     If .intNormalTrio(1, 1) = .intNormalTrio(2, 1) Or .intNormalTrio(1, 1) = .intNormalTrio(2, 2) Or .intNormalTrio(1, 1) = .intNormalTrio(2, 3) Or .intNormalTrio(1, 1) = .intNormalDuo(2, 1) Or .intNormalTrio(1, 1) = .intNormalDuo(2, 2) Then
                         booAnswer = False
