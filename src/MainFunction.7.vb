@@ -453,7 +453,7 @@ Partial Module MainFunction
                     ' last part with no trailing backslash is never created.
                     MkDir(Left(asPath, intPosition))
                 End If
-                intPosition = InStr(intPosition + 3, asPath, "\")
+                intPosition = InStr(intPosition + 1, asPath, "\")
             Loop
 
             Exit Sub
