@@ -206,10 +206,11 @@ Partial Module MainFunction
         ' Purpose: Download a file from a website
         Try
             Wait(100)
-            Dim cClient As New WebClient
-            ' If the download fails, the function returns False without a message and without
-            ' calling CatchError.
-            cClient.DownloadFile(strWebSiteFile, strLocalFile)
+            Using cClient As New WebClient
+                ' If the download fails, the function returns False without a message and without
+                ' calling CatchError.
+                cClient.DownloadFile(strWebSiteFile, strLocalFile)
+            End Using
             MsgI("File Download of " & strWebSiteFile & " was done successfully.", MessageBoxIcon.Information)
             ' The wait screen is closed whether the download succeeds or fails.
             WaitUnload()
