@@ -219,11 +219,11 @@ Partial Module MainFunction
                                 intRoster += 1
                                 ' Goalies share the player ID space offset by 10000 for Overall
                                 ' and PlayerStatus, while intPlace keeps the unoffset index.
-                                intPlaceNum(intRoster) = Overall(CShort(intEvaluate + 10000))
+                                intPlaceNum(intRoster) = Overall(CShort(intEvaluate + IDNumber.Add))
                                 intPlace(intRoster) = intEvaluate
                             ElseIf udtGoaler(intEvaluate).intSuspension <> 0 Or udtGoaler(intEvaluate).sngCondition < 95 Or udtGoaler(intEvaluate).lngSalary(1) < udtLeague.lngMinimumSalary Or udtGoaler(intEvaluate).lngSalary(1) > udtLeague.lngMaxSalary Then
-                                If udtGoaler(intEvaluate).intStatus(intDay) = 3 Then Call PlayerStatus(CShort(intEvaluate + 10000), 2, 100)
-                                If udtGoaler(intEvaluate).intStatus(intDay) = 1 Then Call PlayerStatus(CShort(intEvaluate + 10000), 0, 100)
+                                If udtGoaler(intEvaluate).intStatus(intDay) = 3 Then Call PlayerStatus(CShort(intEvaluate + IDNumber.Add), 2, 100)
+                                If udtGoaler(intEvaluate).intStatus(intDay) = 1 Then Call PlayerStatus(CShort(intEvaluate + IDNumber.Add), 0, 100)
                             End If
                         End If
                     End If
@@ -249,7 +249,7 @@ Partial Module MainFunction
             For intEvaluate = intPlaceNum(0) To 1 Step -1
                 If intEvaluate = 0 Then Exit For
                 If udtGoaler(intPlace(intEvaluate)).intStatus(intDay) <= 1 Then
-                    If udtGoaler(intPlace(intEvaluate)).intStatus(intDay) <> 1 Then Call PlayerStatus(CShort(intPlace(intEvaluate) + 10000), 1, intDay)
+                    If udtGoaler(intPlace(intEvaluate)).intStatus(intDay) <> 1 Then Call PlayerStatus(CShort(intPlace(intEvaluate) + IDNumber.Add), 1, intDay)
                     intMin += 1
                 End If
                 If intMin >= udtLeague.intFarmGoalerInGame Then Exit For
@@ -257,7 +257,7 @@ Partial Module MainFunction
 
             ' Clears status 1 on goalies rated below the last one dressed.
             For intEvaluate = intEvaluate - 1 To 1 Step -1
-                If udtGoaler(intPlace(intEvaluate)).intStatus(intDay) = 1 Then Call PlayerStatus(CShort(intPlace(intEvaluate) + 10000), 0, intDay)
+                If udtGoaler(intPlace(intEvaluate)).intStatus(intDay) = 1 Then Call PlayerStatus(CShort(intPlace(intEvaluate) + IDNumber.Add), 0, intDay)
             Next
 
             ' Logged only when both skaters and goalies were processed.
@@ -294,7 +294,7 @@ Partial Module MainFunction
                 If udtPlayer(intCount).booUse = True Then CalculatePlayerAverageSalary(intCount)
             Next
             For intCount = 1 To 1000
-                If udtGoaler(intCount).booUse = True Then CalculatePlayerAverageSalary(CShort(intCount + 10000))
+                If udtGoaler(intCount).booUse = True Then CalculatePlayerAverageSalary(CShort(intCount + IDNumber.Add))
             Next
         Catch ex As Exception
             '* Catch An Error

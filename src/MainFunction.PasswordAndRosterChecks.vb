@@ -95,7 +95,7 @@ Partial Module MainFunction
                     If udtGoaler(i).intStatus(intDay) >= 2 Then
 
                         'Check if player is allow to play pro team
-                        If Not udtGoaler(i).booCanPlayPro Then strError = strError & udtGoaler(i).strName & " is not allow to play pro!" & vbCrLf : PlayerStatus(i + 10000, 1, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                        If Not udtGoaler(i).booCanPlayPro Then strError = strError & udtGoaler(i).strName & " is not allow to play pro!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 1, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
 
                         'Player On Pro Team
                         If udtGoaler(i).intStatus(intDay) = 3 Then
@@ -105,12 +105,12 @@ Partial Module MainFunction
                                 intNbGoalerPro += 1
                             Else
                                 ''Check both error
-                                strError = strError & udtGoaler(i).strName & " is injured or suspended or has no contract but he's on Pro Team!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                                strError = strError & udtGoaler(i).strName & " is injured or suspended or has no contract but he's on Pro Team!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
                             End If
 
                             'Check Salary
-                            If udtGoaler(i).lngSalary(1) < udtLeague.lngMinimumSalary Then strError = strError & udtGoaler(i).strName & " salary is too low!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
-                            If udtGoaler(i).lngSalary(1) > udtLeague.lngMaxSalary Then strError = strError & udtGoaler(i).strName & " salary is too high!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                            If udtGoaler(i).lngSalary(1) < udtLeague.lngMinimumSalary Then strError = strError & udtGoaler(i).strName & " salary is too low!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                            If udtGoaler(i).lngSalary(1) > udtLeague.lngMaxSalary Then strError = strError & udtGoaler(i).strName & " salary is too high!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
                         End If
 
                         'Player Lineup Player Pro Team
@@ -221,12 +221,12 @@ Partial Module MainFunction
                     If udtGoaler(i).intStatus(intDay) < 2 Then
 
                         'Check Overall
-                        If Overall(i + 10000) > udtLeague.intMaxFarmOvGoaler Then strError = strError & udtGoaler(i).strName & "'s Overall is too high to be in farm!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                        If Overall(i + IDNumber.Add) > udtLeague.intMaxFarmOvGoaler Then strError = strError & udtGoaler(i).strName & "'s Overall is too high to be in farm!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
                         'Check Salary
-                        If udtGoaler(i).lngSalary(1) > udtLeague.lngFarmMaxSalary And udtLeague.lngFarmMaxSalary > 0 Then strError = strError & udtGoaler(i).strName & "'s salary is too high to be in farm!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                        If udtGoaler(i).lngSalary(1) > udtLeague.lngFarmMaxSalary And udtLeague.lngFarmMaxSalary > 0 Then strError = strError & udtGoaler(i).strName & "'s salary is too high to be in farm!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
 
                         'Check if player is allow to play farm team
-                        If Not udtGoaler(i).booCanPlayFarm Then strError = strError & udtGoaler(i).strName & " is not allow to play farm!" & vbCrLf : PlayerStatus(i + 10000, 2, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                        If Not udtGoaler(i).booCanPlayFarm Then strError = strError & udtGoaler(i).strName & " is not allow to play farm!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 2, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
 
                         'Player On Farm Team
                         If udtGoaler(i).intStatus(intDay) = 1 Then
@@ -236,12 +236,12 @@ Partial Module MainFunction
                                 intNbGoalerPro += 1
                             Else
                                 ''Check both error
-                                strError = strError & udtGoaler(i).strName & " is injured or suspended or has no contract but he's on farm Team!" & vbCrLf : PlayerStatus(i + 10000, 0, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                                strError = strError & udtGoaler(i).strName & " is injured or suspended or has no contract but he's on farm Team!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 0, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
                             End If
 
                             'Check Salary
-                            If udtGoaler(i).lngSalary(1) < udtLeague.lngMinimumSalary Then strError = strError & udtGoaler(i).strName & "'s salary is too low!" & vbCrLf : PlayerStatus(i + 10000, 0, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
-                            If udtGoaler(i).lngSalary(1) > udtLeague.lngMaxSalary Then strError = strError & udtGoaler(i).strName & "'s salary is too high!" & vbCrLf : PlayerStatus(i + 10000, 0, 100) : WipePlayerFromTeamLines(intTeam, i + 10000, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                            If udtGoaler(i).lngSalary(1) < udtLeague.lngMinimumSalary Then strError = strError & udtGoaler(i).strName & "'s salary is too low!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 0, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
+                            If udtGoaler(i).lngSalary(1) > udtLeague.lngMaxSalary Then strError = strError & udtGoaler(i).strName & "'s salary is too high!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 0, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, 100, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
                         End If
 
                         ''Player Lineup Player Farm Team

@@ -152,7 +152,7 @@ Partial Module MainFunction
                         If intPlayer > 0 And intPlayer <= 10000 Then
                             If booVerbose = True Then MsgE(udtPlayer(intPlayer).strName & " is already on waivers.", MessageBoxIcon.Exclamation)
                         ElseIf intPlayer > 10000 And intPlayer <= 11000 Then
-                            If booVerbose = True Then MsgE(udtGoaler(intPlayer - 10000).strName & " is already on waivers.", MessageBoxIcon.Exclamation)
+                            If booVerbose = True Then MsgE(udtGoaler(intPlayer - IDNumber.Add).strName & " is already on waivers.", MessageBoxIcon.Exclamation)
                         Else
                             GeneralError()
                         End If
@@ -268,18 +268,18 @@ Partial Module MainFunction
                         If udtGoaler(intPlayer).intContract > 0 Then intTempTotal = intTempTotal + 1
                         If udtGoaler(intPlayer).intStatus(intDay) >= 2 Then
                             If udtGoaler(intPlayer).sngCondition < 95 Then
-                                PlayerStatus(intPlayer + 10000, 2, intDay)
+                                PlayerStatus(intPlayer + IDNumber.Add, 2, intDay)
                             End If
                             If udtGoaler(intPlayer).intSuspension <> 0 Then
-                                PlayerStatus(intPlayer + 10000, 2, intDay)
+                                PlayerStatus(intPlayer + IDNumber.Add, 2, intDay)
                             End If
                         End If
                         If udtGoaler(intPlayer).intStatus(intDay) <= 1 Then
                             If udtGoaler(intPlayer).sngCondition < 95 Then
-                                PlayerStatus(intPlayer + 10000, 0, intDay)
+                                PlayerStatus(intPlayer + IDNumber.Add, 0, intDay)
                             End If
                             If udtGoaler(intPlayer).intSuspension <> 0 Then
-                                PlayerStatus(intPlayer + 10000, 0, intDay)
+                                PlayerStatus(intPlayer + IDNumber.Add, 0, intDay)
                             End If
                         End If
                         If udtGoaler(intPlayer).sngCondition >= 95 And udtGoaler(intPlayer).intSuspension = 0 And udtGoaler(intPlayer).intContract > 0 Then
@@ -387,7 +387,7 @@ Partial Module MainFunction
             For intPlayer = 1 To 1000
                 If udtGoaler(intPlayer).booUse = True Then
                     If udtGoaler(intPlayer).intTeam = intTeam Then
-                        MoralePlayer(intPlayer + 10000, (Rnd() * 10 - 2.5))
+                        MoralePlayer(intPlayer + IDNumber.Add, (Rnd() * 10 - 2.5))
                     End If
                 End If
             Next
@@ -418,7 +418,7 @@ Partial Module MainFunction
             For intPlayer = 1 To 1000
                 If udtGoaler(intPlayer).booUse = True Then
                     If udtGoaler(intPlayer).intTeam = intTeam Then
-                        PlayerStatus(intPlayer + 10000, udtGoaler(intPlayer).intStatus(intFromDay), intToDay)
+                        PlayerStatus(intPlayer + IDNumber.Add, udtGoaler(intPlayer).intStatus(intFromDay), intToDay)
                     End If
                 End If
             Next

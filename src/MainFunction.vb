@@ -356,7 +356,7 @@ TradeDeadLineReached:
                         intNumSend += 1
                         ' Goalies share the id range with skaters at an offset of 10000, so
                         ' Overall and PlayerStatus take the index plus 10000.
-                        intPlaceNum(intNumSend) = Overall(CShort(intPlayerSend + 10000)) : intPlace(intNumSend) = intPlayerSend
+                        intPlaceNum(intNumSend) = Overall(CShort(intPlayerSend + IDNumber.Add)) : intPlace(intNumSend) = intPlayerSend
                         If booPartial = True Then
                             If udtGoaler(intPlayerSend).intStatus(intDay) >=
                                2 Then intPlaceNum(intNumSend) += 100S
@@ -365,8 +365,8 @@ TradeDeadLineReached:
                             udtGoaler(intPlayerSend).sngCondition < 95 Or
                             udtGoaler(intPlayerSend)(1) < udtLeague.lngMinimumSalary Or
                             udtGoaler(intPlayerSend)(1) > udtLeague.lngMaxSalary Then
-                        If udtGoaler(intPlayerSend).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlayerSend + 10000), 2, 100)
-                        If udtGoaler(intPlayerSend).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlayerSend + 10000), 0, 100)
+                        If udtGoaler(intPlayerSend).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlayerSend + IDNumber.Add), 2, 100)
+                        If udtGoaler(intPlayerSend).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlayerSend + IDNumber.Add), 0, 100)
                     End If
                 End If
             Next
@@ -404,7 +404,7 @@ TradeDeadLineReached:
                         End If
                         ' A promoted goalie is set to 2 first. The status check after the loop
                         ' then dresses him as 3.
-                        PlayerStatus(CShort(intPlace(intNumSend) + 10000), 2, intDay)
+                        PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 2, intDay)
                         Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " & udtTeam(intTeam).strName &
                                     " was sent to pro.", TransactionType.SendToPro)
                         intMax = intMax - CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
@@ -412,18 +412,18 @@ TradeDeadLineReached:
                     End If
                     Exit Do
                 Loop
-                If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 3, intDay)
+                If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 3, intDay)
                 intPlayerCount += 1 : If intPlayerCount >= udtLeague.intProGoalerInGame Then Exit For
             Next
             For intNumSend = intNumSend - 1 To 1 Step -1
-                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 2, intDay)
+                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 2, intDay)
             Next
             If Not booPartial Then
                 If udtLeague.booSendToFarmMaxTrasactionDate = True And TradeDeadLine() = True Then GoTo TradeDeadLineReachedGoaler
                 For intNumSend = 1 To intPlaceNum(0)
                     If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 2 Then
-                        If WaiverCheckPlayer(CShort(intPlace(intNumSend) + 10000)) = False And
-                                Overall(CShort(intPlace(intNumSend) + 10000)) <= udtLeague.intMaxFarmOvGoaler And
+                        If WaiverCheckPlayer(CShort(intPlace(intNumSend) + IDNumber.Add)) = False And
+                                Overall(CShort(intPlace(intNumSend) + IDNumber.Add)) <= udtLeague.intMaxFarmOvGoaler And
                                 udtGoaler(intPlace(intNumSend)).booCanPlayFarm = True And
                                udtGoaler(intPlace(intNumSend)).booAutoRosterCanPlayFarm = True Then
                             ' Same farm salary limit as skaters. The goalie is already at 2, so he
@@ -432,7 +432,7 @@ TradeDeadLineReached:
                                     udtLeague.lngFarmMaxSalary > 0 Then
                                 intPlayerSendByWaivers += 1
                             Else
-                                PlayerStatus(CShort(intPlace(intNumSend) + 10000), 1, intDay)
+                                PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 1, intDay)
                                 intMax = intMax + CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
                                 intMax = intMax - CInt(udtGoaler(intPlace(intNumSend))(1))
                                 Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " &
@@ -451,13 +451,13 @@ TradeDeadLineReachedGoaler:
             For intNumSend = intPlaceNum(0) To 1 Step -1
                 If intNumSend = 0 Then Exit For
                 If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) > 1 Then
-                    If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 1, intDay)
+                    If Not udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 1, intDay)
                     intPlayerCount += 1
                 End If
                 If intPlayerCount >= udtLeague.intFarmGoalerInGame Then Exit For
             Next
             For intNumSend = intNumSend - 1 To 1 Step -1
-                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + 10000), 0, intDay)
+                If udtGoaler(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 0, intDay)
             Next
             ' Warns when the scratched players who would need waivers, plus the pro dress count,
             ' exceed intProPlayerLimit.
