@@ -55,7 +55,7 @@ Partial Public Module MainFunction
             Dim intPlayerSendByWaivers As Integer
             Dim booCapHit As Boolean
             Dim intMax As Integer
-            Dim IstrError As String = ""
+            Dim strError As String = ""
             Dim intProNumOfDay As Short
             Dim intFarmNumOfDay As Short
             ' Days left in each schedule, counting the next day. Example: 82 total with next day
@@ -149,47 +149,47 @@ Partial Public Module MainFunction
             ' positions counts once for each.
             If udtLeague.booFullFarm = True Or udtTeam(intTeam).udtFarm.booFullFarm = True Then
                 If intPlaceNum(0) < 36 Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough Players available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough Players available!" & vbNewLine
                 End If
                 If intPlayer(1) < CShort(udtLeague.intProMinC + udtLeague.intFarmMinC) Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
                 End If
                 If intPlayer(2) < CShort(udtLeague.intProMinLW + udtLeague.intFarmMinLW) Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
                 End If
                 If intPlayer(3) < CShort(udtLeague.intProMinRW + udtLeague.intFarmMinRW) Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
                 End If
                 If intPlayer(1) + intPlayer(2) + intPlayer(3) < CShort(udtLeague.intProMinForward + udtLeague.intFarmMinForward) Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough Forward available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough Forward available!" & vbNewLine
                 End If
                 If intPlayer(4) < CShort(udtLeague.intProMinD + udtLeague.intFarmMinD) Then
-                    IstrError = IstrError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
+                    strError = strError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
                 End If
             Else
                 If intPlaceNum(0) < 18 Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough Players available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough Players available!" & vbNewLine
                 End If
                 If intPlayer(1) < udtLeague.intProMinC Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
                 End If
                 If intPlayer(2) < udtLeague.intProMinLW Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
                 End If
                 If intPlayer(3) < udtLeague.intProMinRW Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
                 End If
                 If intPlayer(1) + intPlayer(2) + intPlayer(3) < udtLeague.intProMinForward Then
-                    booCapHit = True : IstrError = IstrError & "Not Enough Forward available!" & vbNewLine
+                    booCapHit = True : strError = strError & "Not Enough Forward available!" & vbNewLine
                 End If
                 If intPlayer(4) < udtLeague.intProMinD Then
-                    IstrError = IstrError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
+                    strError = strError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
                 End If
             End If
             ' Any shortfall exits before lineup moves. Demotions of unfit players made in the loop
             ' above are already applied.
             If booCapHit = True Then
-                If booVerbose Then MsgE(IstrError, MessageBoxIcon.Exclamation)
+                If booVerbose Then MsgE(strError, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
             Dim booCheckExtraStop As Boolean
