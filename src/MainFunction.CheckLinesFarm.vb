@@ -1037,7 +1037,7 @@ Partial Module MainFunction
                         intCheckLinesPlayer = intCheckLinesPlayer + 1
                         CheckLinesPlayer(intCheckLinesPlayer) = udtName.intExtraForward(intPlayerPosition)
                     Else
-                        strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                        strError = strError & "More that 24 Players Found" & vbNewLine
                         GoTo LastLoop
                     End If
                 End If
@@ -1052,7 +1052,7 @@ Partial Module MainFunction
                         intCheckLinesPlayer = intCheckLinesPlayer + 1
                         CheckLinesPlayer(intCheckLinesPlayer) = udtName.intExtraDefense(intPlayerPosition)
                     Else
-                        strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                        strError = strError & "More that 24 Players Found" & vbNewLine
                         GoTo LastLoop
                     End If
                 End If
@@ -1069,7 +1069,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPenaltyShot(intPlayerPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1090,7 +1090,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.Item(intLine, intPlayerPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1107,7 +1107,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intNormalDuo(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1127,7 +1127,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPPTrio(intLine, intPlayerPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1144,7 +1144,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPPDuo(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1160,7 +1160,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.int44Trio(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1175,7 +1175,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.int44Duo(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1191,7 +1191,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPKTrio(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1206,7 +1206,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPKDuo(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1222,7 +1222,7 @@ Partial Module MainFunction
                             intCheckLinesPlayer = intCheckLinesPlayer + 1
                             CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPK3Duo(intLine, intDuoPosition)
                         Else
-                            strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                            strError = strError & "More that 24 Players Found" & vbNewLine
                             GoTo LastLoop
                         End If
                     End If
@@ -1240,7 +1240,7 @@ Partial Module MainFunction
                         intCheckLinesPlayer = intCheckLinesPlayer + 1
                         CheckLinesPlayer(intCheckLinesPlayer) = udtName.intPK3Trio(intLine, 1)
                     Else
-                        strError = strError & "More that " & CStr(24) & " Players Found" & vbNewLine
+                        strError = strError & "More that 24 Players Found" & vbNewLine
                         GoTo LastLoop
                     End If
                 End If

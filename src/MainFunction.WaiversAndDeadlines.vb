@@ -54,7 +54,7 @@ Partial Module MainFunction
                 End If
             End If
         Catch ex As Exception
-            TeamOverall = CStr(0)
+            TeamOverall = "0"
             CatchError(ex)
         End Try
     End Function
