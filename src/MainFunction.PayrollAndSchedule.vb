@@ -191,20 +191,20 @@ Partial Module MainFunction
                                     If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
                                 Else
                                     ''So we are counting as league minimum
-                                    Dim intConvert As Single
+                                    Dim sngConvert As Single
                                     'Start with health
-                                    intConvert = CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
+                                    sngConvert = CSng(udtPlayer(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
                                     ' In league-minimum mode only the part above
                                     ' lngBuriedContract counts, floored at zero. A salary of
                                     ' 1,500,000 with 1,000,000 buried adds 500,000, while
                                     ' 900,000 adds nothing.
-                                    If intConvert < 0 Then intConvert = 0
+                                    If sngConvert < 0 Then sngConvert = 0
                                     ' The sum passes through Single, which holds whole numbers
                                     ' exactly only up to 16,777,216. Above that the total is
                                     ' rounded to a value Single can hold.
-                                    If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
+                                    If udtPlayer(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + sngConvert)
                                     'Suspension
-                                    If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
+                                    If udtPlayer(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - sngConvert)
 
                                 End If
                             Else
@@ -256,13 +256,13 @@ Partial Module MainFunction
                                     If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(lngPayroll - CLng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) * udtLeague.int1WayContractSalaryCapPct / 100)
                                 Else
                                     ''So we are counting as league minimum
-                                    Dim intConvert As Single
+                                    Dim sngConvert As Single
                                     'Start with health
-                                    intConvert = CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
-                                    If intConvert < 0 Then intConvert = 0
-                                    If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + intConvert)
+                                    sngConvert = CSng(udtGoaler(intCounter).lngSalary(intSalaryYearCheck)) - CSng(udtLeague.lngBuriedContract)
+                                    If sngConvert < 0 Then sngConvert = 0
+                                    If udtGoaler(intCounter).sngCondition >= udtLeague.intInjuryPayroll Then lngPayroll = CUInt(CSng(lngPayroll) + sngConvert)
                                     'Suspension
-                                    If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - intConvert)
+                                    If udtGoaler(intCounter).intSuspension > 0 And udtLeague.booSuspensionPayroll Then lngPayroll = CUInt(CSng(lngPayroll) - sngConvert)
                                 End If
                             Else
                                 'Exclude from Payroll
