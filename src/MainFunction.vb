@@ -352,7 +352,7 @@ TradeDeadLineReached:
             intNumSend = 0
             For intPlayerSend = 1 To 1000
                 If udtGoaler(intPlayerSend).booUse = True And udtGoaler(intPlayerSend).intTeam = intTeam Then
-                    If udtGoaler(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtGoaler(intPlayerSend).intSuspension - intDay) < 0 And udtGoaler(intPlayerSend).intContract > 0 And udtGoaler(intPlayerSend)(1) >= udtLeague.lngMinimumSalary And udtGoaler(intPlayerSend)(1) <= udtLeague.lngMaxSalary Then
+                    If udtGoaler(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtGoaler(intPlayerSend).intSuspension - intDay) < 0 And udtGoaler(intPlayerSend).intContract > 0 And udtGoaler(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtGoaler(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
                         intNumSend += 1
                         ' Goalies share the id range with skaters at an offset of 10000, so
                         ' Overall and PlayerStatus take the index plus 10000.
@@ -363,8 +363,8 @@ TradeDeadLineReached:
                         End If
                     ElseIf udtGoaler(intPlayerSend).intSuspension <> 0 Or
                             udtGoaler(intPlayerSend).sngCondition < 95 Or
-                            udtGoaler(intPlayerSend)(1) < udtLeague.lngMinimumSalary Or
-                            udtGoaler(intPlayerSend)(1) > udtLeague.lngMaxSalary Then
+                            udtGoaler(intPlayerSend).lngSalary(1) < udtLeague.lngMinimumSalary Or
+                            udtGoaler(intPlayerSend).lngSalary(1) > udtLeague.lngMaxSalary Then
                         If udtGoaler(intPlayerSend).intStatus(intDay) = 3 Then PlayerStatus(CShort(intPlayerSend + IDNumber.Add), 2, 100)
                         If udtGoaler(intPlayerSend).intStatus(intDay) = 1 Then PlayerStatus(CShort(intPlayerSend + IDNumber.Add), 0, 100)
                     End If
@@ -389,11 +389,11 @@ TradeDeadLineReached:
                     If intNumSend = 0 Then Exit For
                     If udtGoaler(intPlace(intNumSend)).intStatus(intDay) < 2 Then
                         If udtLeague.intSalaryCap = 1 Or udtLeague.intSalaryCap = 3 Or udtLeague.intSalaryCap = 4 Or udtLeague.intSalaryCap = 6 Then
-                            If intMax + udtGoaler(intPlace(intNumSend))(1) > udtLeague.lngSalaryCapValue Then
+                            If intMax + udtGoaler(intPlace(intNumSend)).lngSalary(1) > udtLeague.lngSalaryCapValue Then
                                 intNumSend -= 1 : Continue Do
                             End If
                         ElseIf udtLeague.intSalaryCap = 2 Or udtLeague.intSalaryCap = 5 Then
-                            If intMax + udtGoaler(intPlace(intNumSend))(1) >
+                            If intMax + udtGoaler(intPlace(intNumSend)).lngSalary(1) >
                                udtLeague.lngSalaryCapValue + udtTeam(intTeam).lngFinance Then
                                 intNumSend -= 1 : Continue Do
                             End If
@@ -407,8 +407,8 @@ TradeDeadLineReached:
                         PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 2, intDay)
                         Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " & udtTeam(intTeam).strName &
                                     " was sent to pro.", TransactionType.SendToPro)
-                        intMax = intMax - CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
-                        intMax = intMax + CInt(udtGoaler(intPlace(intNumSend))(1))
+                        intMax = intMax - CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend)).lngSalary(1))
+                        intMax = intMax + CInt(udtGoaler(intPlace(intNumSend)).lngSalary(1))
                     End If
                     Exit Do
                 Loop
@@ -428,13 +428,13 @@ TradeDeadLineReached:
                                udtGoaler(intPlace(intNumSend)).booAutoRosterCanPlayFarm = True Then
                             ' Same farm salary limit as skaters. The goalie is already at 2, so he
                             ' simply stays scratched.
-                            If udtGoaler(intPlace(intNumSend))(1) > udtLeague.lngFarmMaxSalary And
+                            If udtGoaler(intPlace(intNumSend)).lngSalary(1) > udtLeague.lngFarmMaxSalary And
                                     udtLeague.lngFarmMaxSalary > 0 Then
                                 intPlayerSendByWaivers += 1
                             Else
                                 PlayerStatus(CShort(intPlace(intNumSend) + IDNumber.Add), 1, intDay)
-                                intMax = intMax + CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend))(1))
-                                intMax = intMax - CInt(udtGoaler(intPlace(intNumSend))(1))
+                                intMax = intMax + CInt(udtLeague.intFarmSalaryPct / 100 * udtGoaler(intPlace(intNumSend)).lngSalary(1))
+                                intMax = intMax - CInt(udtGoaler(intPlace(intNumSend)).lngSalary(1))
                                 Transaction(udtGoaler(intPlace(intNumSend)).strName & " of " &
                                     udtTeam(intTeam).strName & " was sent to farm.", TransactionType.SendToFarm)
                             End If
