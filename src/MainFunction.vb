@@ -117,7 +117,7 @@ Partial Public Module MainFunction
                     ' Condition is projected to intDay at the slowest recovery rate. Example:
                     ' condition 90, sngLowestRecoveryRate 2.5 and intDay 3 give 95, which passes.
                     ' The suspension test passes only when intSuspension is below intDay.
-                    If udtPlayer(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtPlayer(intPlayerSend).intSuspension - intDay) < 0 And udtPlayer(intPlayerSend).intContract > 0 And udtPlayer(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtPlayer(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
+                    If udtPlayer(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtPlayer(intPlayerSend).intSuspension - intDay < 0 And udtPlayer(intPlayerSend).intContract > 0 And udtPlayer(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtPlayer(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
                         If udtPlayer(intPlayerSend)(1) = True Then intPlayer(1) += 1
                         If udtPlayer(intPlayerSend)(2) = True Then intPlayer(2) += 1
                         If udtPlayer(intPlayerSend)(3) = True Then intPlayer(3) += 1
@@ -151,19 +151,19 @@ Partial Public Module MainFunction
                 If intPlaceNum(0) < 36 Then
                     booCapHit = True : strError = strError & "Not Enough Players available!" & vbNewLine
                 End If
-                If intPlayer(1) < CShort(udtLeague.intProMinC + udtLeague.intFarmMinC) Then
+                If intPlayer(1) < udtLeague.intProMinC + udtLeague.intFarmMinC Then
                     booCapHit = True : strError = strError & "Not Enough " & strPosition(1) & " available!" & vbNewLine
                 End If
-                If intPlayer(2) < CShort(udtLeague.intProMinLW + udtLeague.intFarmMinLW) Then
+                If intPlayer(2) < udtLeague.intProMinLW + udtLeague.intFarmMinLW Then
                     booCapHit = True : strError = strError & "Not Enough " & strPosition(2) & " available!" & vbNewLine
                 End If
-                If intPlayer(3) < CShort(udtLeague.intProMinRW + udtLeague.intFarmMinRW) Then
+                If intPlayer(3) < udtLeague.intProMinRW + udtLeague.intFarmMinRW Then
                     booCapHit = True : strError = strError & "Not Enough " & strPosition(3) & " available!" & vbNewLine
                 End If
-                If intPlayer(1) + intPlayer(2) + intPlayer(3) < CShort(udtLeague.intProMinForward + udtLeague.intFarmMinForward) Then
+                If intPlayer(1) + intPlayer(2) + intPlayer(3) < udtLeague.intProMinForward + udtLeague.intFarmMinForward Then
                     booCapHit = True : strError = strError & "Not Enough Forward available!" & vbNewLine
                 End If
-                If intPlayer(4) < CShort(udtLeague.intProMinD + udtLeague.intFarmMinD) Then
+                If intPlayer(4) < udtLeague.intProMinD + udtLeague.intFarmMinD Then
                     strError = strError & "Not Enough " & strPosition(4) & " available!" & vbNewLine : booCapHit = True
                 End If
             Else
@@ -352,7 +352,7 @@ TradeDeadLineReached:
             intNumSend = 0
             For intPlayerSend = 1 To 1000
                 If udtGoaler(intPlayerSend).booUse = True And udtGoaler(intPlayerSend).intTeam = intTeam Then
-                    If udtGoaler(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And CShort(udtGoaler(intPlayerSend).intSuspension - intDay) < 0 And udtGoaler(intPlayerSend).intContract > 0 And udtGoaler(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtGoaler(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
+                    If udtGoaler(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtGoaler(intPlayerSend).intSuspension - intDay < 0 And udtGoaler(intPlayerSend).intContract > 0 And udtGoaler(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtGoaler(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
                         intNumSend += 1
                         ' Goalies share the id range with skaters at an offset of 10000, so
                         ' Overall and PlayerStatus take the index plus 10000.
