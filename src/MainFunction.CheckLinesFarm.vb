@@ -27,7 +27,6 @@ Partial Module MainFunction
             '-----------------------------------------------------
             Dim intPlayerPosition As Short
             Dim intLine As Short
-            Dim booValid As Boolean
             Dim strError As String
             Dim CheckLinesPlayer(25) As Short '2024.03.25 Change the tracking size to 25 versus 24 for better clarity
             Dim intCheckLinesPlayer As Short
