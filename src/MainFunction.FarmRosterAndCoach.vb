@@ -23,11 +23,6 @@ Partial Module MainFunction
             strMsg = ""
             Dim booError As Boolean, booSkipForward As Boolean, booLastRun As Boolean
 
-            '* Prepare Variable
-            Dim intTmp As Short
-            intTmp = udtLeague.intFarmScheduleTotalDay - udtLeague.intNextDay + 1
-            If intTmp < 0 Then intTmp = 0
-
             '* Reset Array
             ResetPlaceArray()
 
