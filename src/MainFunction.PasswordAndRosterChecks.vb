@@ -158,14 +158,14 @@ Partial Module MainFunction
             If intTeam < 1 Or intTeam > 100 Then GeneralError() : Return False
             If Not udtTeam(intTeam).booUse Then GeneralError() : Return False
 
-            Dim intNbCenterPro As Integer,
-                intNbLeftWingPro As Integer,
-                intNbRightWingPro As Integer,
-                intNbDefensemanPro As Integer,
-                intNbGoalerPro As Integer,
-                intNbPlayerPro As Integer,
-                intNbForwardPro As Integer,
-                intNbInjSusNoContractPro As Integer,
+            Dim intNbCenterFarm As Integer,
+                intNbLeftWingFarm As Integer,
+                intNbRightWingFarm As Integer,
+                intNbDefensemanFarm As Integer,
+                intNbGoalerFarm As Integer,
+                intNbPlayerFarm As Integer,
+                intNbForwardFarm As Integer,
+                intNbInjSusNoContractFarm As Integer,
                 intNbNotOnProTeam As Integer
 
             CheckFarmRoster = True
@@ -187,12 +187,12 @@ Partial Module MainFunction
                             'Check if can play
                             If udtPlayer(i).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtPlayer(i).intSuspension - intDay < 0 And udtPlayer(i).intContract > 0 Then
                                 'Counting
-                                If udtPlayer(i).booPosition(1) Then intNbCenterPro += 1
-                                If udtPlayer(i).booPosition(2) Then intNbLeftWingPro += 1
-                                If udtPlayer(i).booPosition(3) Then intNbRightWingPro += 1
-                                If udtPlayer(i).booPosition(1) Or udtPlayer(i).booPosition(2) Or udtPlayer(i).booPosition(3) Then intNbForwardPro += 1
-                                If udtPlayer(i).booPosition(4) Then intNbDefensemanPro += 1
-                                intNbPlayerPro += 1
+                                If udtPlayer(i).booPosition(1) Then intNbCenterFarm += 1
+                                If udtPlayer(i).booPosition(2) Then intNbLeftWingFarm += 1
+                                If udtPlayer(i).booPosition(3) Then intNbRightWingFarm += 1
+                                If udtPlayer(i).booPosition(1) Or udtPlayer(i).booPosition(2) Or udtPlayer(i).booPosition(3) Then intNbForwardFarm += 1
+                                If udtPlayer(i).booPosition(4) Then intNbDefensemanFarm += 1
+                                intNbPlayerFarm += 1
                             Else
                                 ''Check both error
                                 strError = strError & udtPlayer(i).strName & " is injured or suspended or has no contract but he's on farm Team!" & vbCrLf : PlayerStatus(i, 0, 100) : WipePlayerFromTeamLines(intTeam, i, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
@@ -206,7 +206,7 @@ Partial Module MainFunction
                         ''Player Lineup Player Farm Team
                         If udtPlayer(i).intStatus(intDay) = 0 Then
                             If udtPlayer(i).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtPlayer(i).intSuspension - intDay < 0 And udtPlayer(i).intContract > 0 Then
-                                intNbInjSusNoContractPro += 1
+                                intNbInjSusNoContractFarm += 1
                             End If
                         End If
 
@@ -233,7 +233,7 @@ Partial Module MainFunction
                             'Check if can play
                             If udtGoaler(i).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtGoaler(i).intSuspension - intDay < 0 And udtGoaler(i).intContract > 0 Then
                                 'Counting
-                                intNbGoalerPro += 1
+                                intNbGoalerFarm += 1
                             Else
                                 ''Check both error
                                 strError = strError & udtGoaler(i).strName & " is injured or suspended or has no contract but he's on farm Team!" & vbCrLf : PlayerStatus(i + IDNumber.Add, 0, 100) : WipePlayerFromTeamLines(intTeam, i + IDNumber.Add, intDay, False, WipePlayerFromTeamLinesType.Both) : intGlobalTemp = 1
@@ -247,7 +247,7 @@ Partial Module MainFunction
                         ''Player Lineup Player Farm Team
                         If udtGoaler(i).intStatus(intDay) = 0 Then
                             If udtGoaler(i).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtGoaler(i).intSuspension - intDay < 0 And udtGoaler(i).intContract > 0 Then
-                                intNbInjSusNoContractPro += 1
+                                intNbInjSusNoContractFarm += 1
                             End If
                         End If
 
@@ -258,18 +258,18 @@ Partial Module MainFunction
             Next
 
             If udtLeague.booFullFarm Or udtTeam(intTeam).udtFarm.booFullFarm Then
-                If intNbCenterPro < udtLeague.intFarmMinC Then strError = strError & "Not enough Centers available in Farm Team! " & intNbCenterPro & " Dressed. " & udtLeague.intFarmMinC & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbLeftWingPro < udtLeague.intFarmMinLW Then strError = strError & "Not enough Left Wings available in Farm Team! " & intNbLeftWingPro & " Dressed. " & udtLeague.intFarmMinLW & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbRightWingPro < udtLeague.intFarmMinRW Then strError = strError & "Not enough Right Wings available in Farm Team! " & intNbRightWingPro & " Dressed. " & udtLeague.intFarmMinRW & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbForwardPro < udtLeague.intFarmMinForward Then strError = strError & "Not enough Forward available in Farm Team! " & intNbForwardPro & " Dressed. " & udtLeague.intFarmMinForward & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbDefensemanPro < udtLeague.intFarmMinD Then strError = strError & "Not enough Defenseman available in Farm Team! " & intNbDefensemanPro & " Dressed. " & udtLeague.intFarmMinD & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbGoalerPro < 2 Then strError = strError & "Not enough Goalie available in Farm Team! " & intNbGoalerPro & " Dressed. " & 2 & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbPlayerPro < 18 Then strError = strError & "Not enough Players available in Farm Team! " & intNbPlayerPro & " Dressed. " & 18 & " Required." & vbCrLf : CheckFarmRoster = False
-                If intNbGoalerPro > udtLeague.intFarmGoalerInGame Then strError = strError & "Too many Goalie available in Farm Team! " & intNbGoalerPro & " Dressed. " & udtLeague.intFarmGoalerInGame & " Maximum." & vbCrLf : CheckFarmRoster = False
-                If intNbPlayerPro > udtLeague.intFarmPlayerInGame Then strError = strError & "Too many Players available in Farm Team! " & intNbPlayerPro & " Dressed. Maximum is " & udtLeague.intFarmPlayerInGame & "." & vbCrLf : CheckFarmRoster = False
-                If intNbInjSusNoContractPro + intNbPlayerPro + intNbGoalerPro > udtLeague.intFarmPlayerLimit Then strError = strError & "Maximum Players Limit Reached in Farm Team!" & vbCrLf : CheckFarmRoster = False
+                If intNbCenterFarm < udtLeague.intFarmMinC Then strError = strError & "Not enough Centers available in Farm Team! " & intNbCenterFarm & " Dressed. " & udtLeague.intFarmMinC & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbLeftWingFarm < udtLeague.intFarmMinLW Then strError = strError & "Not enough Left Wings available in Farm Team! " & intNbLeftWingFarm & " Dressed. " & udtLeague.intFarmMinLW & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbRightWingFarm < udtLeague.intFarmMinRW Then strError = strError & "Not enough Right Wings available in Farm Team! " & intNbRightWingFarm & " Dressed. " & udtLeague.intFarmMinRW & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbForwardFarm < udtLeague.intFarmMinForward Then strError = strError & "Not enough Forward available in Farm Team! " & intNbForwardFarm & " Dressed. " & udtLeague.intFarmMinForward & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbDefensemanFarm < udtLeague.intFarmMinD Then strError = strError & "Not enough Defenseman available in Farm Team! " & intNbDefensemanFarm & " Dressed. " & udtLeague.intFarmMinD & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbGoalerFarm < 2 Then strError = strError & "Not enough Goalie available in Farm Team! " & intNbGoalerFarm & " Dressed. " & 2 & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbPlayerFarm < 18 Then strError = strError & "Not enough Players available in Farm Team! " & intNbPlayerFarm & " Dressed. " & 18 & " Required." & vbCrLf : CheckFarmRoster = False
+                If intNbGoalerFarm > udtLeague.intFarmGoalerInGame Then strError = strError & "Too many Goalie available in Farm Team! " & intNbGoalerFarm & " Dressed. " & udtLeague.intFarmGoalerInGame & " Maximum." & vbCrLf : CheckFarmRoster = False
+                If intNbPlayerFarm > udtLeague.intFarmPlayerInGame Then strError = strError & "Too many Players available in Farm Team! " & intNbPlayerFarm & " Dressed. Maximum is " & udtLeague.intFarmPlayerInGame & "." & vbCrLf : CheckFarmRoster = False
+                If intNbInjSusNoContractFarm + intNbPlayerFarm + intNbGoalerFarm > udtLeague.intFarmPlayerLimit Then strError = strError & "Maximum Players Limit Reached in Farm Team!" & vbCrLf : CheckFarmRoster = False
             Else
-                If intNbPlayerPro > udtLeague.intFarmPlayerInGame - 1 Then strError = strError & "Too many Players available in Farm Team! " & intNbPlayerPro & " Dressed. Maximum is " & udtLeague.intFarmPlayerInGame - 1 & "." & vbCrLf : CheckFarmRoster = False
+                If intNbPlayerFarm > udtLeague.intFarmPlayerInGame - 1 Then strError = strError & "Too many Players available in Farm Team! " & intNbPlayerFarm & " Dressed. Maximum is " & udtLeague.intFarmPlayerInGame - 1 & "." & vbCrLf : CheckFarmRoster = False
             End If
 
             If intNbNotOnProTeam < 20 Then strError = strError & "Not enough Players available in Pro Team! " & intNbNotOnProTeam & " Dressed. 20 Required." & vbCrLf : CheckFarmRoster = False
