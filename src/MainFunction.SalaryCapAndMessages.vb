@@ -249,10 +249,10 @@ Partial Module MainFunction
                         ' positions counts toward each, so the forward sum can exceed the number
                         ' of distinct forwards.
                         If udtPlayer(intPlayer).sngCondition >= 95 And udtPlayer(intPlayer).intSuspension = 0 And udtPlayer(intPlayer).intContract > 0 Then
-                            If udtPlayer(intPlayer)(1) = True Then intTempC += 1
-                            If udtPlayer(intPlayer)(2) = True Then intTempLW += 1
-                            If udtPlayer(intPlayer)(3) = True Then intTempRW += 1
-                            If udtPlayer(intPlayer)(4) = True Then intTempD += 1
+                            If udtPlayer(intPlayer).booPosition(1) = True Then intTempC += 1
+                            If udtPlayer(intPlayer).booPosition(2) = True Then intTempLW += 1
+                            If udtPlayer(intPlayer).booPosition(3) = True Then intTempRW += 1
+                            If udtPlayer(intPlayer).booPosition(4) = True Then intTempD += 1
                         End If
                         'Check avialble Pro
                         If udtPlayer(intPlayer).intStatus(intDay) >= 2 And udtPlayer(intPlayer).sngCondition >= 95 And udtPlayer(intPlayer).intSuspension = 0 And udtPlayer(intPlayer).intContract > 0 Then intTempGProLimit = intTempGProLimit + 1

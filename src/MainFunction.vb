@@ -118,10 +118,10 @@ Partial Public Module MainFunction
                     ' condition 90, sngLowestRecoveryRate 2.5 and intDay 3 give 95, which passes.
                     ' The suspension test passes only when intSuspension is below intDay.
                     If udtPlayer(intPlayerSend).sngCondition + (sngLowestRecoveryRate * (intDay - 1)) >= 95 And udtPlayer(intPlayerSend).intSuspension - intDay < 0 And udtPlayer(intPlayerSend).intContract > 0 And udtPlayer(intPlayerSend).lngSalary(1) >= udtLeague.lngMinimumSalary And udtPlayer(intPlayerSend).lngSalary(1) <= udtLeague.lngMaxSalary Then
-                        If udtPlayer(intPlayerSend)(1) = True Then intPlayer(1) += 1
-                        If udtPlayer(intPlayerSend)(2) = True Then intPlayer(2) += 1
-                        If udtPlayer(intPlayerSend)(3) = True Then intPlayer(3) += 1
-                        If udtPlayer(intPlayerSend)(4) = True Then intPlayer(4) += 1
+                        If udtPlayer(intPlayerSend).booPosition(1) = True Then intPlayer(1) += 1
+                        If udtPlayer(intPlayerSend).booPosition(2) = True Then intPlayer(2) += 1
+                        If udtPlayer(intPlayerSend).booPosition(3) = True Then intPlayer(3) += 1
+                        If udtPlayer(intPlayerSend).booPosition(4) = True Then intPlayer(4) += 1
                         intNumSend += 1
                         intPlaceNum(intNumSend) = Overall(intPlayerSend) : intPlace(intNumSend) = intPlayerSend
                         If booPartial = True Then
@@ -206,11 +206,11 @@ Partial Public Module MainFunction
                     ' dressed, and the cursor drops to the next rank within the same pass of the
                     ' For.
                     If booCheckExtraStop = True Then
-                        If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then
-                        ElseIf (udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
+                        If udtPlayer(intPlace(intNumSend)).booPosition(1) = True And intPlayer(1) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(2) = True And intPlayer(2) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(3) = True And intPlayer(3) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(4) = True And intPlayer(4) > 0 Then
+                        ElseIf (udtPlayer(intPlace(intNumSend)).booPosition(1) = True Or udtPlayer(intPlace(intNumSend)).booPosition(2) = True Or udtPlayer(intPlace(intNumSend)).booPosition(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
                         Else
                             If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(intPlace(intNumSend), 2, intDay)
                             ' Lowering intNumSend and using Continue Do skips a player without
@@ -247,11 +247,11 @@ Partial Public Module MainFunction
                     Exit Do
                 Loop
                 If Not udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 3 Then PlayerStatus(intPlace(intNumSend), 3, intDay)
-                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
-                If udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
-                If udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
-                If udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
-                If udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
+                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend)).booPosition(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(1) = True Or udtPlayer(intPlace(intNumSend)).booPosition(2) = True Or udtPlayer(intPlace(intNumSend)).booPosition(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
                 ' Example: 20 pro slots, 17 already dressed, one C and two D still owed gives 3 >=
                 ' 20 - 17, so the next picks must fill those. The ElseIf test counts the forward
                 ' minimum (index 5) instead of C, LW and RW.
@@ -312,11 +312,11 @@ TradeDeadLineReached:
                     ' the next rank without a second decrement.
                     If udtPlayer(intPlace(intNumSend)).intStatus(intDay) > 1 Then Continue For
                     If booCheckExtraStop = True Then
-                        If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then
-                        ElseIf udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then
-                        ElseIf (udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
+                        If udtPlayer(intPlace(intNumSend)).booPosition(1) = True And intPlayer(1) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(2) = True And intPlayer(2) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(3) = True And intPlayer(3) > 0 Then
+                        ElseIf udtPlayer(intPlace(intNumSend)).booPosition(4) = True And intPlayer(4) > 0 Then
+                        ElseIf (udtPlayer(intPlace(intNumSend)).booPosition(1) = True Or udtPlayer(intPlace(intNumSend)).booPosition(2) = True Or udtPlayer(intPlace(intNumSend)).booPosition(3) = True) AndAlso (booCheckExtra = True And intPlayer(5) > 0) Then
                         Else
                             If udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(intPlace(intNumSend), 0, intDay)
                             intNumSend -= 1
@@ -326,11 +326,11 @@ TradeDeadLineReached:
                     Exit Do
                 Loop
                 If Not udtPlayer(intPlace(intNumSend)).intStatus(intDay) = 1 Then PlayerStatus(intPlace(intNumSend), 1, intDay)
-                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend))(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
-                If udtPlayer(intPlace(intNumSend))(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
-                If udtPlayer(intPlace(intNumSend))(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
-                If udtPlayer(intPlace(intNumSend))(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
-                If udtPlayer(intPlace(intNumSend))(1) = True Or udtPlayer(intPlace(intNumSend))(2) = True Or udtPlayer(intPlace(intNumSend))(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
+                intPlayerCheck += 1 : If udtPlayer(intPlace(intNumSend)).booPosition(1) = True And intPlayer(1) > 0 Then intPlayer(1) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(2) = True And intPlayer(2) > 0 Then intPlayer(2) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(3) = True And intPlayer(3) > 0 Then intPlayer(3) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(4) = True And intPlayer(4) > 0 Then intPlayer(4) -= 1
+                If udtPlayer(intPlace(intNumSend)).booPosition(1) = True Or udtPlayer(intPlace(intNumSend)).booPosition(2) = True Or udtPlayer(intPlace(intNumSend)).booPosition(3) = True Then If intPlayer(5) > 0 Then intPlayer(5) -= 1
                 If intPlayer(1) + intPlayer(2) + intPlayer(3) + intPlayer(4) >= udtLeague.intFarmPlayerInGame - intPlayerCheck Then
                     booCheckExtraStop = True : booCheckExtra = False
                 ElseIf intPlayer(4) + intPlayer(5) >= udtLeague.intFarmPlayerInGame - intPlayerCheck Then
