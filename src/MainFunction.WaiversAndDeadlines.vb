@@ -66,12 +66,12 @@ Partial Module MainFunction
     Function TodayDateLess(ByVal intDays As Double) As Date
         ' Purpose : Give today's date minus a certain number of days
         Try
-            Dim dateStart As Date = CDate(Now)
+            Dim dateStart As Date = Now
             Dim spanDays As TimeSpan = TimeSpan.FromDays(intDays)
-            TodayDateLess = CDate(dateStart - spanDays)
+            TodayDateLess = dateStart - spanDays
         Catch ex As Exception
             CatchError(ex)
-            TodayDateLess = CDate(Nothing)
+            TodayDateLess = Nothing
         End Try
     End Function
 
@@ -288,8 +288,8 @@ Partial Module MainFunction
                 If BooVerbose = True Then MsgE(udtTeam(intTeam).strName & " cannot claim " & udtPlayer(udtLeague.udtWaiver(intWaiverNumber).intPlayer).strName & " from waivers because " & vbNewLine & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", MessageBoxIcon.Exclamation)
                 Transaction(udtTeam(intTeam).strName & " cannot claim " & udtPlayer(udtLeague.udtWaiver(intWaiverNumber).intPlayer).strName & " from waivers because " & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", TransactionType.Waiver)
             ElseIf udtLeague.udtWaiver(intWaiverNumber).intPlayer > 10000 And udtLeague.udtWaiver(intWaiverNumber).intPlayer <= 11000 Then
-                If BooVerbose = True Then MsgE(udtTeam(intTeam).strName & " cannot claim " & udtGoaler(CShort(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add)).strName & " from waivers because " & vbNewLine & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", MessageBoxIcon.Exclamation)
-                Transaction(udtTeam(intTeam).strName & " cannot claim " & udtGoaler(CShort(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add)).strName & " from waivers because " & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", TransactionType.Waiver)
+                If BooVerbose = True Then MsgE(udtTeam(intTeam).strName & " cannot claim " & udtGoaler(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add).strName & " from waivers because " & vbNewLine & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", MessageBoxIcon.Exclamation)
+                Transaction(udtTeam(intTeam).strName & " cannot claim " & udtGoaler(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add).strName & " from waivers because " & udtTeam(udtLeague.udtWaiver(intWaiverNumber).intToTeam).strName & " has already claimed him and has priority.", TransactionType.Waiver)
             Else
                 GeneralError()
             End If
@@ -317,9 +317,9 @@ skip:
                 GMTeamTransaction(intTeam, udtTeam(intTeam).strName & " show interest in " & udtPlayer(udtLeague.udtWaiver(intWaiverNumber).intPlayer).strName & " from waiver.")
                 If BooVerbose = True Then MsgI(udtTeam(intTeam).strName & " show interest in " & udtPlayer(udtLeague.udtWaiver(intWaiverNumber).intPlayer).strName & " from waiver.", MessageBoxIcon.Information)
             ElseIf udtLeague.udtWaiver(intWaiverNumber).intPlayer > 10000 And udtLeague.udtWaiver(intWaiverNumber).intPlayer <= 11000 Then
-                Transaction(udtTeam(intTeam).strName & " show interest in " & udtGoaler(CShort(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add)).strName & " from waiver.", TransactionType.Waiver)
-                GMTeamTransaction(intTeam, udtTeam(intTeam).strName & " show interest in " & udtGoaler(CShort(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add)).strName & " from waiver.")
-                If BooVerbose = True Then MsgI(udtTeam(intTeam).strName & " show interest in " & udtGoaler(CShort(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add)).strName & " from waiver.", MessageBoxIcon.Information)
+                Transaction(udtTeam(intTeam).strName & " show interest in " & udtGoaler(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add).strName & " from waiver.", TransactionType.Waiver)
+                GMTeamTransaction(intTeam, udtTeam(intTeam).strName & " show interest in " & udtGoaler(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add).strName & " from waiver.")
+                If BooVerbose = True Then MsgI(udtTeam(intTeam).strName & " show interest in " & udtGoaler(udtLeague.udtWaiver(intWaiverNumber).intPlayer - IDNumber.Add).strName & " from waiver.", MessageBoxIcon.Information)
             Else
                 GeneralError()
             End If
