@@ -571,8 +571,8 @@ TradeDeadLineReachedGoaler:
                     If eType <> WipePlayerFromTeamLinesType.Pro Then udtLines.Add(udtTeam(intTeam).udtFarm.udtLine(intCount))
                 End If
             Next
-            For Each udtName As TypeLine In udtLines
-                With udtName
+            For Each udtLine As TypeLine In udtLines
+                With udtLine
                     If intPlayer > 10000 Then
                         Dim intGoaler As Short = CShort(intPlayer - IDNumber.Add)
                         If .intStartGoaler = intGoaler Then .intStartGoaler = 0
